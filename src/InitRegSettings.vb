@@ -20,7 +20,7 @@ Module InitRegSettings
 	Public giSuccess As Boolean
 	Public gbGenDebugFile As Boolean
 	Public gbThinClient As Boolean
-	Private a_BSInfo As BSInfo26.BSInstallInfo
+	Private a_BSInfo As New BSInfo26.BSInstallInfo
 
 	' Need CP number (4 chars)
 	' Version Number (4 chars)
@@ -339,16 +339,16 @@ Module InitRegSettings
                 'log the bomb
                 CSC_Utilities.writeLogItem("Changing installType to EVAL -CheckTValid = false", False)
 
-            ElseIf lnumdays <= 2 Then
+            ElseIf lDaysInstalled <= 2 Then
 
                 sVerifiedInstallType = "F"
-                CSC_Utilities.writeLogItem("Changing installType to BOGUS -  CheckTValid = True - daysinstalled = " & lnumdays, False)
+                CSC_Utilities.writeLogItem("Changing installType to BOGUS -  CheckTValid = True - daysinstalled = " & lDaysInstalled, False)
             Else
                 'Have a valid Timebased version with a valid HF date and it less then 2 days old so it is still valid
                 ' and therefore allow this machine to running this based on the registry info
                 sVerifiedInstallType = "E"
                 'log the bomb
-                CSC_Utilities.writeLogItem("Changing installType to EVAL -  CheckTValid = True - daysinstalled = " & lnumdays, False)
+                CSC_Utilities.writeLogItem("Changing installType to EVAL -  CheckTValid = True - daysinstalled = " & lDaysInstalled, False)
             End If
             '
 

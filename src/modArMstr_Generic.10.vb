@@ -2,7 +2,7 @@ Imports Microsoft.VisualBasic.Compatibility.VB6
 
 Partial Module modArMstr_Generic
 	
-    Public Sub refreshTabOLD()
+    Public Sub refreshTab()
         Call writeLogItem("Entering refreshTab", False)
         Dim e As Object
         Dim DTemp As String
@@ -162,7 +162,7 @@ Partial Module modArMstr_Generic
     End Sub
 	
     ''' <summary>
-    ''' This repeats the grid layout of tabs 1 and 2 in refreshTabOLD but does not call Set1ARTabs
+    ''' This repeats the grid layout of tabs 1 and 2 in refreshTab but does not call Set1ARTabs
     ''' or Set2ARTabs. Tabs 0 and 3 are left as they are. A change to headers or widths in one
     ''' routine has to be made in the other as well, or the two layouts will drift apart.
     ''' </summary>

@@ -125,7 +125,7 @@ Partial Module modArMstr_Generic
 
         ' Saved under the current version key, so a later version does not see it until the
         ' preferences are carried over.
-        SaveSetting(CSC_Utilities.Get_sVersion(), "Preferences", "VIEWREPORTScale", CStr(iviewscale))
+        SaveSetting(CSC_Utilities.Get_sVersion(), "Preferences", "ArReportScale", CStr(iviewscale))
     End Sub
     Public Sub setARDefPrintSettings(ByRef sPrintArea As String)
         writeLogItem("Entring setARDefPrintSettings", False)
@@ -460,11 +460,11 @@ Err_GetInterestApplication:
         toFlexRows = ToFlexgrid.Rows.Count()
 
 
-        ' Source row 0 is never copied; copying starts at row 1 and includes the last row.
-        If fromFlexRows > 0 Then
+        ' Copying starts at source row 0 and includes the last row.
+        If fromFlexRows >= 0 Then
 
 
-            For i = 1 To fromFlexRows
+            For i = 0 To fromFlexRows
                 'Make sure no blank row is added to the grid.
                 If IsDate(FromFlexgrid.Rows(i).Cells(0).Value) And IsNumeric(FromFlexgrid.Rows(i).Cells(1).Value) Then
 

@@ -417,8 +417,8 @@ ERROR_DETERMINE_FIRST_INTEREST_row:
         On Error GoTo thereisanerror
         GARVANEX_Utilities.writeLogItem("Entering AR_Exit_the_System, dCurrentTransDate = " & dCurrentTransDate & " and dBeginTransDate = " & dBeginTransDate, False)
 
-        iBeginMonthDay = Day(dBeginTransDate)
-        iCurrentTransDateDay = Day(dCurrentTransDate)
+        iBeginMonthDay = VB.Day(dBeginTransDate)
+        iCurrentTransDateDay = VB.Day(dCurrentTransDate)
         iCurrentTransDateMonth = Month(dCurrentTransDate)
         iCurrentTransDateYear = Year(dCurrentTransDate)
 

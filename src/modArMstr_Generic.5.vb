@@ -373,6 +373,7 @@ CheckInstall:
         SetGlobalAutoSaveVars(sVersion)
         SaveDefaultPrinterInRegistry(sVersion)
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
+        Application.Run(frmMainForm)
         Exit Sub
 EndSub:
         writeLogItem("Error in Main at area " & ai & " - Tab = " & frmMainForm.SSTab1.SelectedIndex & " - " & Err.Number & " - " & Err.Description, False)
