@@ -135,6 +135,7 @@ SortPartialTRArray_err:
 				next_time = TransArray(y).tDate
 			End If
 		Next 
+		If ending_idx > starting_idx Then SortPartialTRArray(TransArray, starting_idx, ending_idx)
 		
 		
 		

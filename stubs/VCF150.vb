@@ -477,7 +477,8 @@ Namespace VCF150
             Changed()
         End Sub
 
-        ''' <summary>Copies the values of a range of another sheet (a handle from SS) into this one.</summary>
+        ''' <summary>Copies the values (not the formats) of a range of another sheet, a handle from SS,
+        ''' into this one.</summary>
         Public Sub CopyRange(ByVal nDstRow1 As Integer, ByVal nDstCol1 As Integer, ByVal nDstRow2 As Integer, ByVal nDstCol2 As Integer, ByVal hSrcSheet As Integer, ByVal nSrcRow1 As Integer, ByVal nSrcCol1 As Integer, ByVal nSrcRow2 As Integer, ByVal nSrcCol2 As Integer)
             Dim src As ISheet = SheetHandles(hSrcSheet)
             For r As Integer = 0 To Math.Min(nDstRow2 - nDstRow1, nSrcRow2 - nSrcRow1)
@@ -488,7 +489,6 @@ Namespace VCF150
                         dst.SetBlank()
                     Else
                         PutValue(dst, CellValue(srcCell))
-                        If IsDateCell(srcCell) Then dst.CellStyle = DateStyle(dst.CellStyle)
                     End If
                 Next
             Next
@@ -799,11 +799,13 @@ Namespace VCF150
             Return "$" & CellReference.ConvertNumToColString(nCol - 1) & "$" & nRow
         End Function
 
-        ''' <summary>Reads "A1", "$B$12", "A7:iv11", "Sheet!A1:K15" or a defined name's text into a range
+        ''' <summary>Reads "A1", "$B$12", "A7:iv11", "Sheet!A1:K15", a defined name or its text into a range
         ''' and the sheet it is on.</summary>
         Private Function ParseArea(ByVal sText As String, ByRef nSheet As Integer) As F1Range
             Dim s As String = If(sText, "").Trim().TrimStart("="c)
             If s = "" Then Throw New ArgumentException("No range given")
+            Dim oName As IName = FindName(s)
+            If oName IsNot Nothing Then s = oName.RefersToFormula
             nSheet = mSheet
             Dim nBang As Integer = s.LastIndexOf("!"c)
             If nBang >= 0 Then

@@ -1,0 +1,52 @@
+''' <summary>Saving a case, opening it again, the recent-files list and a new case.</summary>
+Public Class FileTests
+
+    <Fact>
+    Public Sub SavedCaseOpensAgainWithItsFieldsAndRows()
+        OnUi("STANDALONE", Sub()
+                               OpenCase()
+                               Dim sSaved As String = Path.Combine(CaseDir, "Saved.AM8")
+                               ResetFieldInARBook("CASENO", "2024-DM-9")
+                               Main.FlexPayment.Rows(0).Cells(2).Value = "555.00"
+                               SaveSetting("AM26", "FILELIST", "Currentfile", sSaved)
+                               saveARFile(True)
+                               Assert.False(gbModified)
+                               Assert.Equal(sSaved, GetSetting("AM26", "FILELIST", "1", ""))
+                               OpenCase("Default.AM8")
+                               Assert.Equal("", Main.sNAME.Text)
+                               Assert.Equal(0, Main.FlexPayment.Rows.Count - 1)
+                               recallARfile(1)
+                               Assert.Equal("2024-DM-9", Main.CASENO.Text)
+                               Assert.Equal("Sample v. Sample", Main.sNAME.Text)
+                               Assert.Equal("555.00", Main.FlexPayment.Rows(0).Cells(2).Value)
+                               Assert.Equal(4, Main.FlexPayment.Rows.Count)
+                               Assert.Equal("Semi-monthly", Main.flexchildsupport.Rows(0).Cells(3).Value)
+                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RecentFilesMoveANewNameToTheTopAndKeepEight()
+        OnUi("STANDALONE", Sub()
+                               For i As Integer = 1 To 9
+                                   ARfilelistmanage("case" & i & ".AM8", Main)
+                               Next
+                               ARfilelistmanage("case9.AM8", Main)
+                               Assert.Equal("case9.AM8", GetSetting("AM26", "FILELIST", "1", ""))
+                               Assert.Equal("case2.AM8", GetSetting("AM26", "FILELIST", "8", ""))
+                               Assert.Equal("&1 - case9.AM8", Main.mnufile1(1).Text)
+                               Assert.True(Main.mnufile1(8).Available Or Main.mnufile1(8).Visible)
+                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NewCaseOpensTheBlankDefaultCase()
+        OnUi("STANDALONE", Sub()
+                               OpenCase()
+                               SetEvaluationVersion(False)
+                               Main.mnuNewFile.PerformClick()
+                               Assert.Equal("", Main.sNAME.Text)
+                               Assert.Equal("KS", Main.STATE.Text)
+                               Assert.Equal("", GetSetting("AM26", "FILELIST", "Currentfile", "x"))
+                           End Sub)
+    End Sub
+End Class
