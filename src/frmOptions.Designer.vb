@@ -79,14 +79,14 @@
 		Me.cmdChangeColor.Size = New System.Drawing.Size(140, 25)
 		Me.cmdChangeColor.Name = "cmdChangeColor"
 		Me.cmdOK.Text = "OK"
-		Me.cmdOK.Location = New System.Drawing.Point(256, 340)
+		Me.cmdOK.Location = New System.Drawing.Point(284, 300)
 		Me.cmdOK.Size = New System.Drawing.Size(89, 25)
 		Me.cmdOK.Name = "cmdOK"
 		Me.cmdCancel.Text = "Cancel"
-		Me.cmdCancel.Location = New System.Drawing.Point(352, 340)
+		Me.cmdCancel.Location = New System.Drawing.Point(380, 300)
 		Me.cmdCancel.Size = New System.Drawing.Size(89, 25)
 		Me.cmdCancel.Name = "cmdCancel"
-		Me.ClientSize = New System.Drawing.Size(456, 376)
+		Me.ClientSize = New System.Drawing.Size(476, 376)
 		Me.Controls.Add(cmdChangeColor)
 		Me.Controls.Add(cmdOK)
 		Me.Controls.Add(cmdCancel)

@@ -10,9 +10,6 @@ Namespace ComctlLib
     Public Class ToolbarButton
         Inherits ToolStripButton
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal sText As String)
             MyBase.New(sText)
         End Sub

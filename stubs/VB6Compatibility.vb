@@ -91,9 +91,6 @@ Namespace Microsoft.VisualBasic.Compatibility.VB6
         Public Event Click As EventHandler
         Public Event Leave As EventHandler
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal Container As IContainer)
             Container.Add(Me)
         End Sub

@@ -584,8 +584,8 @@ Namespace VCF150
                                     e.Graphics.FillRectangle(b, rc)
                                 End Using
                             End If
-                            ' Text runs on past its cell, as a spreadsheet shows it; numbers stay inside.
-                            Dim rcText As Rectangle = If(cell.CellType = CellType.String, New Rectangle(x, y, Math.Max(w, Width - x), h), rc)
+                            ' Text runs on into an empty cell beside it, as a spreadsheet shows it.
+                            Dim rcText As Rectangle = If(cell.CellType = CellType.String AndAlso CellTextRC(r, c + 1) = "", New Rectangle(x, y, Math.Max(w, Width - x), h), rc)
                             TextRenderer.DrawText(e.Graphics, CellTextRC(r, c), oFont, rcText, Color.Black, TextFormatFlags.Left Or TextFormatFlags.VerticalCenter Or TextFormatFlags.NoPrefix Or TextFormatFlags.SingleLine)
                         End If
                         If ShowGridLines Then e.Graphics.DrawRectangle(Pens.LightGray, rc)
@@ -784,7 +784,7 @@ Namespace VCF150
         End Sub
 
         ''' <summary>Moves the relative cell references of a formula by the given rows and columns.</summary>
-        Public Shared Function ShiftFormula(ByVal sFormula As String, ByVal nRows As Integer, ByVal nCols As Integer) As String
+        Private Shared Function ShiftFormula(ByVal sFormula As String, ByVal nRows As Integer, ByVal nCols As Integer) As String
             Return RefPattern.Replace(sFormula, Function(m As Match) As String
                                                     If m.Groups(1).Success Then Return m.Value
                                                     Dim sCol As String = m.Groups(3).Value.ToUpperInvariant()

@@ -67,7 +67,7 @@ Public Class StartupTests
     <Fact>
     Public Sub CommandLineSplitsIntoAtMostThreeArguments()
         Dim n As Short
-        Dim a1, a2, a3 As String
+        Dim a1 As String = "", a2 As String = "", a3 As String = ""
         ParseCommandLine("case.AM8 /T", n, a1, a2, a3)
         Assert.Equal({"2", "case.AM8", "/T", ""}, {CStr(n), a1, a2, a3})
         ParseCommandLine("a  b", n, a1, a2, a3)
@@ -147,6 +147,7 @@ Public Class StartupTests
         OnUi("STANDALONE", Sub()
                                OpenCase()
                                SaveSetting("AM25", "Preferences", "Firm", "Older Firm LLP")
+                               SaveSetting("AM25", "Preferences", "Def_file_locs", Pref("Def_file_locs"))
                                Using oFirst As New frmFirstTime
                                    oFirst.Show()
                                    oFirst.txtAtrnyName.Text = "J. Counsel"

@@ -12,6 +12,7 @@ Friend Module TestSupport
     Private ReadOnly Worker As Thread = StartWorker()
     Public ReadOnly CaseDir As String = Path.Combine(Path.GetTempPath(), "am-tests-" & Guid.NewGuid().ToString("N"))
     Private bPrepared As Boolean
+    Private bHeld As Boolean
 
     Private Function StartWorker() As Thread
         Dim oThread As New Thread(Sub()
@@ -28,6 +29,7 @@ Friend Module TestSupport
     ''' <summary>Runs body on the forms' thread, after the program's settings and rules workbook
     ''' are in place, as the given installation type.</summary>
     Public Sub OnUi(ByVal sInstallType As String, ByVal body As Action)
+        If bHeld Then Throw New TimeoutException("The forms' thread is still held by an open dialog.")
         Dim oFailure As Exception = Nothing
         Using oDone As New ManualResetEventSlim()
             Work.Add(Sub()
@@ -42,7 +44,8 @@ Friend Module TestSupport
                          End Try
                      End Sub)
             ' A dialog left open holds the forms' thread; the test fails instead of waiting on.
-            If Not oDone.Wait(TimeSpan.FromSeconds(120)) Then Throw New TimeoutException("The forms' thread is held by an open dialog.")
+            bHeld = Not oDone.Wait(TimeSpan.FromSeconds(120))
+            If bHeld Then Throw New TimeoutException("The forms' thread is held by an open dialog.")
         End Using
         If oFailure IsNot Nothing Then Throw New Exception(oFailure.ToString(), oFailure)
     End Sub
