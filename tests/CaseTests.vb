@@ -46,7 +46,7 @@ Public Class CaseTests
     End Sub
 
     <Fact>
-    Public Sub EntryBoxesEditDatesAndAmountsOnlyInALicensedCopy()
+    Public Sub EntryBoxesEditDatesAndAmountsOnlyInALicensedCopyAndFrequencyInTheGrid()
         OnUi("STANDALONE", Sub()
                                OpenCase()
                                Main.SSTab1.SelectedIndex = 1
@@ -60,6 +60,10 @@ Public Class CaseTests
                                Assert.Equal("325.00", Main.FlexAlimony.Rows(0).Cells(2).Value)
                                Assert.Equal(2, Main.FlexAlimony.Rows.Count)
                                Assert.False(Main.GTMaskNum1.Visible)
+                               Main.FlexAlimony.CurrentCell = Main.FlexAlimony.Rows(0).Cells(3)
+                               SetEntryBox(Main.FlexAlimony)
+                               Assert.True(Main.FlexAlimony.IsCurrentCellInEditMode)
+                               Main.FlexAlimony.EndEdit()
                                gsInstallType = "EVALUATION"
                                Main.FlexAlimony.CurrentCell = Main.FlexAlimony.Rows(0).Cells(1)
                                SetEntryBox(Main.FlexAlimony)
