@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 ''' <summary>
 ''' First run of a licensed copy: carries the previous version's preferences over and saves the
-''' attorney's name, which marks the first run as done.
+''' attorney's name, which marks the first run as done, as the name Options and the report use.
 ''' </summary>
 Friend Class frmFirstTime
 	Inherits System.Windows.Forms.Form
@@ -14,6 +14,8 @@ Friend Class frmFirstTime
 
 	Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
 		SaveSetting(Get_sVersion(), "Preferences", "AtrnyName", txtAtrnyName.Text)
+		SaveSetting(Get_sVersion(), "Preferences", "Attorney", txtAtrnyName.Text)
+		SetARPrefsToCurrentSheet()
 		Me.Close()
 	End Sub
 End Class

@@ -85,17 +85,26 @@ Friend Class frmMainForm
 	End Sub
 
 	Private Sub SSTab1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SSTab1.SelectedIndexChanged
-		If SSTab1.SelectedIndex = 3 Then
-			GetStateRateData(STATE.Text)
-			GenerateReport()
-			AddTextToReport()
+		If SSTab1.SelectedIndex = 3 Then BuildReport()
+		' Clear Row and Delete Row act on the grids of these pages; the report page turns them off.
+		If SSTab1.SelectedIndex = 1 Or SSTab1.SelectedIndex = 2 Then
+			MnuClearRow.Enabled = True
+			mnuDelRow.Enabled = True
 		End If
 		refreshTab()
 		setARtab()
 	End Sub
 
+	''' <summary>Builds the current case's report into the book, as the report page shows it.</summary>
+	Private Sub BuildReport()
+		GetStateRateData(STATE.Text)
+		GenerateReport()
+		AddTextToReport()
+	End Sub
+
+	' Only a case that has a file is resaved; an untitled case waits for the user's Save.
 	Private Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
-		If gbModified Then SaveCurrentFile(True)
+		If gbModified And GetSetting(Get_sVersion(), "FILELIST", "Currentfile", "") <> "" Then SaveCurrentFile(True)
 	End Sub
 
 	' Find selects the cell it finds; its row is what the report routines read.
@@ -108,6 +117,11 @@ Friend Class frmMainForm
 		Dim sName As String = CType(eventSender, Control).Name
 		Dim sValue As String = CType(eventSender, Control).Text
 		ResetFieldInARBook(sName, sValue)
+	End Sub
+
+	' What the program writes into a field goes into the book as what the user types does.
+	Private Sub Field_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles sNAME.TextChanged, TITLE.TextChanged, COUNTY.TextChanged, STATE.TextChanged, CASENO.TextChanged, FIXEDRATE.TextChanged, BEGINNINGDATE.TextChanged, ENDINGDATE.TextChanged, BALANCEFORWARD.TextChanged, INTERESTFORWARD.TextChanged
+		If Not CType(eventSender, Control).Focused Then Field_Leave(eventSender, eventArgs)
 	End Sub
 
 	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
@@ -184,6 +198,7 @@ Friend Class frmMainForm
 	End Sub
 
 	Private Sub mnuFilePrint_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFilePrint.Click
+		BuildReport()
 		PrintARPage("ArReport")
 	End Sub
 

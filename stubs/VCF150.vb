@@ -168,9 +168,13 @@ Namespace VCF150
             Return SheetHandles.Count - 1
         End Function
 
+        ''' <summary>The last row that holds a cell; a row whose cells were cleared away does not count.</summary>
         Public ReadOnly Property LastRow As Integer
             Get
-                Return If(ActiveSheet.PhysicalNumberOfRows = 0, 0, ActiveSheet.LastRowNum + 1)
+                For r As Integer = ActiveSheet.LastRowNum To 0 Step -1
+                    If ActiveSheet.GetRow(r)?.PhysicalNumberOfCells > 0 Then Return r + 1
+                Next
+                Return 0
             End Get
         End Property
 

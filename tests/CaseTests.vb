@@ -23,8 +23,6 @@ Public Class CaseTests
                                ResetFieldInARBook("CASENO", "2024-DM-7")
                                ResetFieldInARBook("BALANCEFORWARD", "250")
                                Assert.True(gbModified)
-                               Main.CASENO.Text = ""
-                               Main.BALANCEFORWARD.Text = ""
                                RefreshAllfieldsFromF1Book()
                                Assert.Equal("2024-DM-7", Main.CASENO.Text)
                                Assert.Equal("250", Main.BALANCEFORWARD.Text)
@@ -75,9 +73,10 @@ Public Class CaseTests
     Public Sub ClearAndDeleteRowActOnTheCurrentGrid()
         OnUi("EVALUATION", Sub()
                                OpenCase()
-                               ' As at start: a visit to the report page turns both commands off for the session.
-                               Main.MnuClearRow.Enabled = True
-                               Main.mnuDelRow.Enabled = True
+                               Main.SSTab1.SelectedIndex = 3
+                               Assert.False(Main.MnuClearRow.Enabled Or Main.mnuDelRow.Enabled)
+                               Main.SSTab1.SelectedIndex = 2
+                               Assert.True(Main.MnuClearRow.Enabled And Main.mnuDelRow.Enabled)
                                gsGridName = "FlexPayment"
                                gsSelRow = 0
                                Main.MnuClearRow.PerformClick()

@@ -38,6 +38,40 @@ Public Class FileTests
                            End Sub)
     End Sub
 
+    ' Runs the autosave timer for a while; a window that opens stops it and is counted and closed.
+    Private Shared Function WindowsWhileAutosaving() As Integer
+        Dim nWindows As Integer
+        Main.Timer1.Interval = 10
+        Answering(Sub(f)
+                      nWindows += 1
+                      Main.Timer1.Enabled = False
+                      f.Close()
+                  End Sub, Sub()
+                               Main.Timer1.Enabled = True
+                               Dim dEnd As Date = Now.AddSeconds(1)
+                               Do While Now < dEnd
+                                   Application.DoEvents()
+                               Loop
+                               Main.Timer1.Enabled = False
+                           End Sub)
+        Return nWindows
+    End Function
+
+    <Fact>
+    Public Sub AutosaveResavesOnlyACaseThatHasAFile()
+        OnUi("STANDALONE", Sub()
+                               OpenCase("Default.AM8")
+                               gbModified = True
+                               Assert.Equal(0, WindowsWhileAutosaving())
+                               Assert.True(gbModified)
+                               Dim sSaved As String = Path.Combine(CaseDir, "Autosaved.AM8")
+                               SaveSetting("AM26", "FILELIST", "Currentfile", sSaved)
+                               Assert.Equal(0, WindowsWhileAutosaving())
+                               Assert.False(gbModified)
+                               Assert.True(File.Exists(sSaved))
+                           End Sub)
+    End Sub
+
     <Fact>
     Public Sub NewCaseOpensTheBlankDefaultCase()
         OnUi("STANDALONE", Sub()

@@ -34,9 +34,38 @@ Public Class ReportTests
                                    Dim dDays As Double = (CDate(Cell(nRow, 2)) - CDate(Cell(nRow - 1, 2))).TotalDays
                                    Assert.Equal(Math.Round(CDbl(Cell(nRow - 1, 7)) * 0.085 * dDays / 365, 2), CDbl(Cell(nRow, 9)), 2)
                                Next
-                               Assert.Equal("Credit", Cell(14 + Enumerable.Range(14, nRows).First(Function(r) Cell(r, 3) = "Credit") - 14, 3))
+                               ' The sample's credit of -100 shows as 100 paid and lowers the balance.
+                               Assert.Equal(100.0, Val(Cell(Enumerable.Range(14, nRows).First(Function(r) Cell(r, 3) = "Credit"), 5)))
                                Assert.Equal(CDbl(Cell(13 + nRows, 7)) + CDbl(Cell(13 + nRows, 10)), CDbl(Cell(13 + nRows, 11)), 2)
                                Assert.Equal("Report!$A$1:$K$" & Main.F1Book1.LastRow, Main.F1Book1.DefinedName("ArReport"))
+                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReportRebuiltEndsWhereTheFirstBuildEnded()
+        OnUi("EVALUATION", Sub()
+                               OpenCase()
+                               Main.SSTab1.SelectedIndex = 3
+                               Dim sArea As String = Main.F1Book1.DefinedName("ArReport")
+                               For i As Integer = 1 To 2
+                                   Main.SSTab1.SelectedIndex = 0
+                                   Main.SSTab1.SelectedIndex = 3
+                               Next
+                               Assert.Equal(sArea, Main.F1Book1.DefinedName("ArReport"))
+                               Assert.Equal(sArea, "Report!$A$1:$K$" & Main.F1Book1.LastRow)
+                           End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ANonNumericBalanceForwardIsReportedAsTheZeroTheFieldShows()
+        OnUi("EVALUATION", Sub()
+                               OpenCase()
+                               Main.BALANCEFORWARD.Text = "abc"
+                               ResetFieldInARBook("BALANCEFORWARD", "abc")
+                               Main.SSTab1.SelectedIndex = 3
+                               Assert.Equal("0", Main.BALANCEFORWARD.Text)
+                               Assert.Equal("0.00", Cell(13, 7))
+                               Assert.DoesNotContain("#VALUE!", Enumerable.Range(13, 40).Select(Function(r) Cell(r, 7)))
                            End Sub)
     End Sub
 
@@ -88,9 +117,12 @@ Public Class ReportTests
     End Sub
 
     <Fact>
-    Public Sub PageSetupHeaderAndFooterArePrintedWithTheReport()
+    Public Sub PrintBuildsTheCurrentCasesReportWithThePageSetupsHeaderAndFooter()
         OnUi("STANDALONE", Sub()
-                               BuildReport()
+                               OpenCase()
+                               Main.SSTab1.SelectedIndex = 3
+                               Main.SSTab1.SelectedIndex = 0
+                               Main.FlexPayment.Rows(0).Cells(2).Value = "555.00"
                                Using oSetup As New frmPageSetup
                                    oSetup.Show()
                                    oSetup.PageHeader(0).Text = "Prepared for the hearing"
@@ -98,12 +130,13 @@ Public Class ReportTests
                                    oSetup.bOK.PerformClick()
                                End Using
                                File.Delete(VCF150.F1Book.PrintFile)
-                               PrintARPage("ArReport")
+                               SetEvaluationVersion(False)
+                               Main.mnuFilePrint.PerformClick()
                                Dim aLines() As String = File.ReadAllLines(VCF150.F1Book.PrintFile)
                                Assert.Equal("Prepared for the hearing", aLines.First())
                                Assert.Equal("Page footer text", aLines.Last())
                                Assert.Contains(aLines, Function(l) l.Contains("Sample v. Sample"))
-                               Assert.Contains(aLines, Function(l) l.StartsWith(vbTab & "1/20/2024" & vbTab & "Payment"))
+                               Assert.Contains(aLines, Function(l) l.StartsWith(vbTab & "1/20/2024" & vbTab & "Payment" & vbTab & vbTab & "555" & vbTab))
                            End Sub)
     End Sub
 

@@ -155,7 +155,14 @@ Public Class StartupTests
                                End Using
                                Assert.Equal("Older Firm LLP", Pref("Firm"))
                                Assert.Equal("J. Counsel", Pref("AtrnyName"))
+                               Dim oOptions As frmOptions = AM.My.MyProject.Forms.frmOptions
+                               oOptions.Show()
+                               Assert.Equal("J. Counsel", oOptions.ATTORNEYNAME.Text)
+                               oOptions.cmdCancel.PerformClick()
                                Assert.Equal("Older Firm LLP", GetSpecificField("FIRM"))
+                               Main.SSTab1.SelectedIndex = 3
+                               Dim nPreparedBy As Integer = Enumerable.Range(1, 11).First(Function(c) Main.F1Book1.get_TextRC(2, c) = "Prepared by:")
+                               Assert.Equal("J. Counsel", Main.F1Book1.get_TextRC(2, nPreparedBy + 1))
                            End Sub)
     End Sub
 End Class

@@ -27,7 +27,7 @@ Friend Module TestSupport
     End Function
 
     ''' <summary>Runs body on the forms' thread, after the program's settings and rules workbook
-    ''' are in place, as the given installation type.</summary>
+    ''' are in place, as the given installation type, with no unsaved change.</summary>
     Public Sub OnUi(ByVal sInstallType As String, ByVal body As Action)
         If bHeld Then Throw New TimeoutException("The forms' thread is still held by an open dialog.")
         Dim oFailure As Exception = Nothing
@@ -36,6 +36,7 @@ Friend Module TestSupport
                          Try
                              Prepare()
                              gsInstallType = sInstallType
+                             gbModified = False
                              body()
                          Catch ex As Exception
                              oFailure = ex
