@@ -452,17 +452,16 @@ Verify_Error:
                 Else
                     sArg3 = sArg3 & cChar_Renamed
                 End If
-            Else
+            ElseIf bArgInProgress Then
                 bArgInProgress = False
-                ' Every blank moves to the next slot, even between blanks. So 'a b' fills sArg1
-                ' and sArg2, 'a  b' puts b in sArg3, and a leading blank skips sArg1.
+                ' The blank that ends an argument moves to the next slot; other blanks are
+                ' skipped. So 'a b' and ' a  b' both fill sArg1 and sArg2.
                 If iArgOn = 1 Then
                     iArgOn = 2
                 ElseIf iArgOn = 2 Then
                     iArgOn = 3
                 Else
-                    ' A blank seen while on the third slot ends the scan. So 'a b c d' never reads
-                    ' d, and 'a   b' never reads b.
+                    ' A blank after the third argument ends the scan. So 'a b c d' never reads d.
                     Exit For
                 End If
             End If

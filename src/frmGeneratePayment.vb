@@ -45,7 +45,7 @@ Friend Class frmGeneratePayment
 				
                 ' If both dates parse and start is before end, the blank frequency must be what
                 ' failed, so the message names the required fields.
-                If Not IsDate(Me.gtnStartDate.TextDisplay) Or Not IsDate(Me.gtnEndDate.TextDisplay) Or Me.Combo1.SelectedIndex = -1 Then
+                If Not IsDate(Me.gtnStartDate.TextDisplay) OrElse Not IsDate(Me.gtnEndDate.TextDisplay) OrElse Me.Combo1.SelectedIndex = -1 OrElse CDate(gtnStartDate.TextDisplay) >= CDate(gtnEndDate.TextDisplay) Then
                     If IsDate(Me.gtnStartDate.TextDisplay) AndAlso IsDate(Me.gtnEndDate.TextDisplay) AndAlso CDate(gtnStartDate.TextDisplay) < CDate(gtnEndDate.TextDisplay) Then
                         MsgBox("Date is invalid or Start Date, End Date, and Frequency must be entered", MsgBoxStyle.Exclamation, "Field blank")
                     Else
@@ -54,7 +54,7 @@ Friend Class frmGeneratePayment
                     Exit Sub
                 End If
 				
-                If Not IsNumeric(gtAmount.TextDisplay) Then
+                If Not IsNumeric(gtAmount.TextDisplay) OrElse CDbl(gtAmount.TextDisplay) <= 0 Then
                     MsgBox("The amount must be entered and greater than zero!", MsgBoxStyle.Exclamation, "Amount Invalid")
                     Me.gtAmount.Focus()
                     Exit Sub

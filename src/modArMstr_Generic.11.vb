@@ -20,6 +20,7 @@ Partial Module modArMstr_Generic
         Call writeLogItem("Entering getARdatafromfile - fname=" & fname, False)
 
         Dim currentRow As String()
+        Dim MyReader As Microsoft.VisualBasic.FileIO.TextFieldParser = Nothing
 
 
         ' Any runtime error, such as a row with too few fields, is logged with the current row
@@ -94,15 +95,22 @@ Partial Module modArMstr_Generic
         ' When the file is missing, parsing is skipped but the grids are still rebuilt, holding
         ' only their caption rows.
         If System.IO.File.Exists(fname) Then
-            Using MyReader As New Microsoft.VisualBasic.FileIO.TextFieldParser(fname)
+            ' Not a Using block: Resume Next cannot go back into one, so a bad row would end the
+            ' load there.
+            MyReader = New Microsoft.VisualBasic.FileIO.TextFieldParser(fname)
                 MyReader.TextFieldType = FileIO.FieldType.Delimited
                 ' TextFieldParser honours quoted fields by default, so a quoted value may contain
                 ' commas.
                 MyReader.SetDelimiters(",")
                 While Not MyReader.EndOfData
+                    ' A line the reader cannot split leaves no fields, so it is skipped.
+                    currentRow = New String() {}
                     currentRow = MyReader.ReadFields()
                     If currentRow.Length > 0 Then
                         strVariableName = currentRow(0)
+                        ' A field missing from a row stays blank rather than keeping the last row's.
+                        strValue2 = ""
+                        strValue3 = ""
                         ' The first field names the value; the following fields carry its data.
                         Select Case strVariableName
                             Case "FOOTER"
@@ -114,7 +122,7 @@ Partial Module modArMstr_Generic
                                 strValue = currentRow(1)
                                 SaveSetting(CStr(Get_sVersion()), "Preferences", "PrintHeader", strValue)
                             Case "STATE"
-                                If strStateAbbr = "TZ" Then strStateAbbr = "TX"
+                                If currentRow(1) = "TZ" Then currentRow(1) = "TX"
                                 strValue = currentRow(1)
                                 Call SetDefNameFromFile(strVariableName, strValue)
                             ' These single-value fields are passed straight to the screen by name.
@@ -206,7 +214,7 @@ Partial Module modArMstr_Generic
                     End If
                 End While
 
-            End Using
+            MyReader.Close()
 
         End If
 
@@ -246,8 +254,8 @@ Partial Module modArMstr_Generic
         Call RefreshAllfieldsFromF1Book()
 
         ' This line is reached even after errors handled above, because the handler resumes rather
-        ' than exiting.
-        bDidntOpenFile = False
+        ' than exiting; only a file that was there to read counts as opened.
+        bDidntOpenFile = Not System.IO.File.Exists(fname)
 
         Call writeLogItem("Exiting getARdatafromfile - bDidntOpenFile = " & bDidntOpenFile, False)
 
@@ -257,6 +265,8 @@ Partial Module modArMstr_Generic
 FileDidntOpen:
 
         Call writeLogItem("getARdatafromfile error = " & Err.Number & " - " & Err.Description & " - vname = " & strVariableName, False)
+        ' A file that could not be opened is not read at all, and the flag stays set.
+        If MyReader Is Nothing Then Exit Sub
 
         Resume Next
 

@@ -195,7 +195,8 @@ Partial Module modArMstr_Generic
 
         ' Busy-waits iNumber seconds while DoEvents keeps the splash screen painting and
         ' responsive.
-        Do While (VB.Timer) < (tstart + iNumber)
+        ' The timer restarts at midnight; the wait ends there too.
+        Do While (VB.Timer) < (tstart + iNumber) And VB.Timer >= tstart
             System.Windows.Forms.Application.DoEvents()
             ' Shows the whole seconds left, rounded by CShort.
             frmSplash.Label1.Text = CStr(CShort(iNumber + tstart - VB.Timer))
@@ -274,9 +275,9 @@ Partial Module modArMstr_Generic
             CurrentItemMonth = Month(CDate(TransArray(i).tDate))
             CurrentItemYear = Year(CDate(TransArray(i).tDate))
             ' A month change alone counts as a new month even if the year also changed; the year
-            ' is only tracked so that the same month in a later year still flips.
+            ' is tracked so that the same month in a later year still flips.
             If CurrentItemMonth <> TransArrayMonth Then
-                If CurrentItemMonth = 1 Then
+                If CurrentItemYear <> TransArrayYear Then
                     TransArrayYear = CurrentItemYear
                 End If
                 TransArrayMonth = CurrentItemMonth
@@ -359,7 +360,7 @@ Err_GetColortoAltWith:
 
         ' Only letter column names are shaded; a numeric or empty divider value is skipped
         ' entirely.
-        If Not IsNumeric(sCOL1DIVIDER) Then
+        If Not IsNumeric(sCOL1DIVIDER) And sCOL1DIVIDER <> "" Then
             sCOL1DIVIDER1 = 0
             ' Converts a one- or two-letter column name to its number: Asc("A") is 65, so "A"
             ' gives 1 and "Z" 26. Example: "AB" gives (1 * 26) + 2 = 28.
@@ -371,7 +372,7 @@ Err_GetColortoAltWith:
             frmMainForm.F1Book1.SetSelection(9, CInt(sCOL1DIVIDER1), nLastRow, CInt(sCOL1DIVIDER1))
             frmMainForm.F1Book1.SetCellFormat(iBorder)
         End If
-        If Not IsNumeric(sCOL2DIVIDER) Then
+        If Not IsNumeric(sCOL2DIVIDER) And sCOL2DIVIDER <> "" Then
             sCOL2DIVIDER1 = 0
             If len(sCOL2DIVIDER) > 1 Then
                 sCOL2DIVIDER1 = sCOL2DIVIDER1 + (Asc(Left(sCOL2DIVIDER, 1)) - 64) * 26
@@ -380,7 +381,7 @@ Err_GetColortoAltWith:
             frmMainForm.F1Book1.SetSelection(9, CInt(sCOL2DIVIDER1), nLastRow, CInt(sCOL2DIVIDER1))
             frmMainForm.F1Book1.SetCellFormat(iBorder)
         End If
-        If Not IsNumeric(sCOL3DIVIDER) Then
+        If Not IsNumeric(sCOL3DIVIDER) And sCOL3DIVIDER <> "" Then
             sCOL3DIVIDER1 = 0
             If len(sCOL3DIVIDER) > 1 Then
                 sCOL3DIVIDER1 = sCOL3DIVIDER1 + (Asc(Left(sCOL3DIVIDER, 1)) - 64) * 26
@@ -389,7 +390,7 @@ Err_GetColortoAltWith:
             frmMainForm.F1Book1.SetSelection(9, CInt(sCOL3DIVIDER1), nLastRow, CInt(sCOL3DIVIDER1))
             frmMainForm.F1Book1.SetCellFormat(iBorder)
         End If
-        If Not IsNumeric(sCOL4DIVIDER) Then
+        If Not IsNumeric(sCOL4DIVIDER) And sCOL4DIVIDER <> "" Then
             sCOL4DIVIDER1 = 0
             If len(sCOL4DIVIDER) > 1 Then
                 sCOL4DIVIDER1 = sCOL4DIVIDER1 + (Asc(Left(sCOL4DIVIDER, 1)) - 64) * 26
@@ -516,13 +517,13 @@ Err_GetInterestApplication:
 
         If (UBound(jArray) > 0) Then
             For i = 1 To UBound(jArray)
-                ' Element i goes to grid row i - 1; elements without an amount or a valid date add
-                ' no row.
+                ' Each element with an amount and a valid date adds the next grid row; the others
+                ' add no row.
                 If Not IsNothing(jArray(i).tAmount) And IsDate(jArray(i).tDate) Then
-                    Flexgrid.Rows.Add()
+                    Dim iNewRow As Integer = Flexgrid.Rows.Add()
 
-                    Flexgrid.Rows(i - 1).Cells(0).Value = jArray(i).tDate
-                    Flexgrid.Rows(i - 1).Cells(1).Value = jArray(i).tAmount
+                    Flexgrid.Rows(iNewRow).Cells(0).Value = jArray(i).tDate
+                    Flexgrid.Rows(iNewRow).Cells(1).Value = jArray(i).tAmount
                 End If
             Next i
 

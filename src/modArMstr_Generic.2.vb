@@ -97,7 +97,7 @@ Partial Module modArMstr_Generic
             End If
         Next
         'set the mru captions
-        frmMainForm.mnufile1(1).Text = "&1 - " & File1 & sTrialstr
+        TempFrm.mnufile1(1).Text = "&1 - " & File1 & sTrialstr
         TempFrm.mnufile1(2).Text = "&2 - " & File2 & sTrialstr
         TempFrm.mnufile1(3).Text = "&3 - " & File3 & sTrialstr
         TempFrm.mnufile1(4).Text = "&4 - " & File4 & sTrialstr
@@ -480,8 +480,8 @@ ERROR_DETERMINE_FIRST_INTEREST_row:
             iBeginTransDateMonth = 1
             iCurrentTransDateYear = iCurrentTransDateYear + 1
         End If
-        ' The string is month/day/year. CDate reads it in the current culture's date order.
-        CalcSemiMonthlyDate = CDate(CStr(CShort(iBeginTransDateMonth)) & "/" & CStr(CShort(iDEFAULTDAY)) & "/" & iCurrentTransDateYear)
+        ' Built from year, month and day, so the culture's date order does not matter.
+        CalcSemiMonthlyDate = DateSerial(iCurrentTransDateYear, iBeginTransDateMonth, iDEFAULTDAY)
         Exit Function
 thereisanerror:
         ' Any error returns this far-future date instead of raising, so callers must test for it.

@@ -164,13 +164,12 @@ Partial Module modArMstr_Generic
                             '//  If its an Adjustment do not do anything
                         End If
                         Select Case jArray(i).jFrequency
-                            Case "Semi-monthly"
+                            Case "Semi-monthly", "Semi-Monthly"
                                 dHoldJudge = CalcSemiMonthlyDate(dHoldJudge, dJudge)
                             Case "Bi-weekly", "Weekly", "Monthly"
-                                ' DateAdd steps from the previous result, not from the first date.
-                                ' A monthly order from 1/31 therefore runs 1/31, 2/28, 3/28 once
-                                ' the day is clipped.
-                                dHoldJudge = DateAdd(sHoldMonth, iHoldDay, dHoldJudge)
+                                ' Each step counts from the first date, so a monthly order from
+                                ' 1/31 runs 1/31, 2/29, 3/31: a clipped day does not carry on.
+                                dHoldJudge = DateAdd(sHoldMonth, DateDiff(sHoldMonth, dJudge, dHoldJudge) + iHoldDay, dJudge)
                             Case Else
                                 ' Any other frequency moves the date far past the report end, so a
                                 ' non-recurring row gives at most one transaction and the loop

@@ -377,8 +377,8 @@ CheckInstall:
         Exit Sub
 EndSub:
         writeLogItem("Error in Main at area " & ai & " - Tab = " & frmMainForm.SSTab1.SelectedIndex & " - " & Err.Number & " - " & Err.Description, False)
-        ' After logging, Resume runs the statement that raised the error again.
-        Resume
+        ' After logging, start-up goes on with the statement after the one that failed.
+        Resume Next
 
     End Sub
 
@@ -542,7 +542,7 @@ EndSub:
             frmMainForm.GTMaskNum1.Focus()
             frmMainForm.GTMaskNum1.BringToFront()
             frmMainForm.GTMaskNum1.SelStart = 1
-            frmMainForm.GTMaskNum1.SelLength = Len(frmMainForm.GTMaskDate1.TextDisplay)
+            frmMainForm.GTMaskNum1.SelLength = Len(frmMainForm.GTMaskNum1.TextDisplay)
 
         ElseIf MSFlexgrid.CurrentCell.ColumnIndex = 3 Then
             MSFlexgrid.BeginEdit(True)

@@ -142,7 +142,7 @@ Partial Module modArMstr_Generic
             frmMainForm.GTMaskNum2.Focus()
             frmMainForm.GTMaskNum2.BringToFront()
             frmMainForm.GTMaskNum2.SelStart = 1
-            frmMainForm.GTMaskNum2.SelLength = Len(frmMainForm.GTMaskDate2.TextDisplay)
+            frmMainForm.GTMaskNum2.SelLength = Len(frmMainForm.GTMaskNum2.TextDisplay)
         ElseIf MSFlexgrid.CurrentCell.ColumnIndex = 3 Then
             'We have the combo box for this and it is in the flexgrid, therefore
             'this will stay as is.
@@ -397,10 +397,12 @@ L0:
         setDefaultVTSSettings()
         Exit Sub
 
-' Errors are only logged. No message is shown, and the rest of the open sequence is skipped.
+' Errors are logged and shown, and the rest of the open sequence is skipped.
 L1:
         ErrorMsg = "openARFile Error - " & Err.Number & " - " & Err.Description
         GARVANEX_Utilities.writeLogItem(ErrorMsg, False)
+        GARVANEX_Utilities.gRepaintOff = False
+        MsgBox(ErrorMsg, MsgBoxStyle.Critical, g_sFullVersionName & " - Error - Open Existing File")
     End Sub
 
     ''' <summary>

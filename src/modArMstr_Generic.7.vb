@@ -553,8 +553,8 @@ BadMaint:
         Exit Function
 Outasort:
         writeLogItem("SortJArrayData error = " & Err.Number & " - " & Err.Description, False)
-        ' Resume retries the statement that raised the error after logging it.
-        Resume
+        ' After logging, the sort stops and returns False.
+        Exit Function
 
     End Function
 

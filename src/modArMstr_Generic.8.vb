@@ -119,8 +119,8 @@ SortPartialTRArray_err:
 		sx_time = TimeOfDay
 		delta_time = sx_time - is_time
 		
-		starting_idx = 1
-		ending_idx = 1
+		starting_idx = LBound(TransArray)
+		ending_idx = LBound(TransArray)
 		next_time = TransArray(LBound(TransArray)).tDate
 		' Runs of entries whose tDate strings are exactly equal are resorted by sort level. Three
 		' entries sharing one date string are handed over as a single range.
@@ -239,7 +239,7 @@ SvArrearPrefs_err:
 		End If
 		
 		Dim Msg As Object
-		Msg = MsgBox("error number " & Err.Number & Chr(13) & "Unknown error occurred. Unable to save preferences", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.Question, strFullVersionName & "Save Preferences")
+		Msg = MsgBox("error number " & Err.Number & Chr(13) & "Unknown error occurred. Unable to save preferences", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, strFullVersionName & "Save Preferences")
 		
 	End Sub
 	
@@ -397,12 +397,13 @@ SvArrearPrefs_err:
 			FileClose(iNFile)
 			
 			System.Windows.Forms.Application.DoEvents()
-			frmMainForm.Text = My.Application.Info.Title & "  -  " & frmMainForm.CommonDialog1Open.FileName
+			frmMainForm.Text = My.Application.Info.Title & "  -  " & sFileName
 			ARfilelistmanage(sFileName, frmMainForm)
 			frmMainForm.F1Book1.Modified = False
 			gbModified = False
 		Catch exc As Exception
 			errl = Err.Number
+			If iNFile > 0 Then FileClose(iNFile)
 			If errl <> 32755 Then
 				' Errors numbered above 20000 and below 21000 get their message text from the
 				' spreadsheet control.

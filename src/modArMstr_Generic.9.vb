@@ -20,11 +20,13 @@ Partial Module modArMstr_Generic
         frmMainForm.F1Book1.DoSelChange = False
 		
 		For i = 1 To CInt(frmMainForm.F1Book1.DefinedNameCount)
+			Err.Clear()
 			frmMainForm.F1Book1.Selection = frmMainForm.F1Book1.DefinedNameByIndex(CShort(i))
 			
 			'determine if any part of the range is locked (1 = locked)
 			'if the first part is locked, the rest is assumed to be locked (if not don't save anything)
-			frmMainForm.F1Book1.GetProtection(F1Lock, F1sLock)
+			' A name that cannot be selected is skipped, as a locked one is.
+			If Err.Number = 0 Then frmMainForm.F1Book1.GetProtection(F1Lock, F1sLock) Else F1Lock = True
 			If Not F1Lock Then
 				tv = frmMainForm.F1Book1.Entry
 				' Line breaks are removed so each value stays on one record of the file.

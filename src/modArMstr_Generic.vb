@@ -62,7 +62,7 @@ Partial Module modArMstr_Generic
         Application.DoEvents()
         frmMainForm.F1Book1.EditPasteValues()
         Application.DoEvents()
-        frmMainForm.F1Book1.EnableProtection = False
+        frmMainForm.F1Book1.EnableProtection = True
         ' With no state rate on file, and a state other than FIXED, the line reads "<state name> -
         ' no interest rates have been applied."
         If Not gbStateRateExists And frmMainForm.STATE.Text <> "FIXED" Then
@@ -270,6 +270,7 @@ EndIt:
             Else 'If the text is a date
                 If IsDate(frmMainForm.F1Book1.get_TextRC(lRow, 1)) Then
                     dTransStartDate = CType(frmMainForm.F1Book1.get_TextRC(lRow, 1), DateTime)
+                    If IsDate(frmMainForm.F1Book1.get_TextRC(lRow, 2)) Then dTransEndDate = CType(frmMainForm.F1Book1.get_TextRC(lRow, 2), DateTime)
                 Else ' if text is neither a date or a value
                     GoTo NextsDateFromGrid
                 End If

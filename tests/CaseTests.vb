@@ -106,6 +106,11 @@ Public Class CaseTests
                                    ' What Apply does once its question is answered Yes.
                                    PopulateJGridfromAnotherGrid(Main.FlexPayment, oGenerate.FlexPayment)
                                    SortPaymentTabGrids()
+                                   ' An entry with no date adds no row, and the next fills the first.
+                                   Dim aSkipped(2) As modArMstr_Generic.TransactionInfo
+                                   aSkipped(2).tDate = "4/1/2024" : aSkipped(2).tAmount = "60"
+                                   PopulateJGridfromArray(oGenerate.FlexPayment, aSkipped)
+                                   Assert.Equal("60", oGenerate.FlexPayment.Rows(0).Cells(1).Value)
                                    oGenerate.Command4(3).PerformClick()
                                    Assert.Equal(1, oGenerate.FlexPayment.Rows.Count)
                                    Assert.False(oGenerate.Command4(0).Enabled)

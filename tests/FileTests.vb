@@ -25,6 +25,24 @@ Public Class FileTests
     End Sub
 
     <Fact>
+    Public Sub AFaultyLineLosesOnlyItselfAndAMissingFileIsNotOpened()
+        OnUi("STANDALONE", Sub()
+                               OpenCase()
+                               Dim sCase As String = Path.Combine(CaseDir, "Faulty.AM8")
+                               File.WriteAllText(sCase, File.ReadAllText(Path.Combine(CaseDir, "Evaluation.AM8")) &
+                                                 """MSO"",""3/1/2024"",""50""" & vbCrLf & """Payment"",""6/2/2024""x,""80.00""" & vbCrLf &
+                                                 """Payment"",""6/1/2024"",""70.00""" & vbCrLf)
+                               Dim bDidntOpen As Boolean = True
+                               getARdatafromfile(sCase, bDidntOpen)
+                               Assert.False(bDidntOpen)
+                               Assert.Equal(5, Main.FlexPayment.Rows.Count)
+                               Assert.Equal("", CStr(Main.flexMSO.Rows(1).Cells(3).Value))
+                               getARdatafromfile(Path.Combine(CaseDir, "None.AM8"), bDidntOpen)
+                               Assert.True(bDidntOpen)
+                           End Sub)
+    End Sub
+
+    <Fact>
     Public Sub RecentFilesMoveANewNameToTheTopAndKeepEight()
         OnUi("STANDALONE", Sub()
                                For i As Integer = 1 To 9

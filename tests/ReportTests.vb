@@ -38,6 +38,8 @@ Public Class ReportTests
                                Assert.Equal(100.0, Val(Cell(Enumerable.Range(14, nRows).First(Function(r) Cell(r, 3) = "Credit"), 5)))
                                Assert.Equal(CDbl(Cell(13 + nRows, 7)) + CDbl(Cell(13 + nRows, 10)), CDbl(Cell(13 + nRows, 11)), 2)
                                Assert.Equal("Report!$A$1:$K$" & Main.F1Book1.LastRow, Main.F1Book1.DefinedName("ArReport"))
+                               ' An empty divider column is left unshaded, as a numeric one is.
+                               SetDividerShading(20, "", "", "", "")
                            End Sub)
     End Sub
 

@@ -11,7 +11,17 @@ Public Class RuleTests
     <InlineData("2/16/2023", "1/30/2023", "2/28/2023")>
     <InlineData("12/19/2023", "12/5/2023", "1/5/2024")>
     Public Sub SemiMonthlyDatesComeTwiceAMonth(ByVal sCurrent As String, ByVal sBegin As String, ByVal sExpected As String)
-        Assert.Equal(CDate(sExpected), CalcSemiMonthlyDate(CDate(sCurrent), CDate(sBegin)))
+        Dim dCurrent As Date = CDate(sCurrent), dBegin As Date = CDate(sBegin), dExpected As Date = CDate(sExpected)
+        Dim oCulture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        ' A day-first culture gives the same dates.
+        For Each sCulture As String In {"en-US", "en-GB"}
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(sCulture)
+            Try
+                Assert.Equal(dExpected, CalcSemiMonthlyDate(dCurrent, dBegin))
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = oCulture
+            End Try
+        Next
     End Sub
 
     Private Shared Function Judgments(ByVal ParamArray aRows()() As String) As modArMstr_Generic.JudgmentInfo()
@@ -38,6 +48,10 @@ Public Class RuleTests
                                ExpandJArrayToTRArray(aOrders, aTrans, 4, #5/15/2024#, #1/1/2024#)
                                Assert.Equal({#1/3/2024#, #1/10/2024#, #1/10/2024#}, aTrans.Skip(1).Select(Function(t) CDate(t.tDate)))
                                Assert.Equal({"Other:A"}, aTrans.Skip(3).Select(Function(t) t.tType))
+                               ' Semi-monthly in either spelling comes twice a month.
+                               ReDim aTrans(0)
+                               ExpandJArrayToTRArray(Judgments({"1/5/2024", "10", "Semi-Monthly"}), aTrans, 2, #2/15/2024#, #1/1/2024#)
+                               Assert.Equal({#1/5/2024#, #1/19/2024#, #2/5/2024#}, aTrans.Skip(1).Select(Function(t) CDate(t.tDate)))
                            End Sub)
     End Sub
 
@@ -55,6 +69,16 @@ Public Class RuleTests
         AddSortLeveltoTransArray(aTrans)
         SortTRArrayData(aTrans)
         Assert.Equal({"Child Support:S", "Rate Change:C", "Maintenance:M", "Payment:P"}, aTrans.Skip(1).Select(Function(t) t.tType))
+        ' A run that begins at the array's first slot is sorted from there.
+        Dim aFromZero(2) As modArMstr_Generic.TransactionInfo
+        aFromZero(0).tDate = "1/1/2024" : aFromZero(0).tType = "Payment:P" : aFromZero(0).tSortLevel = 9
+        aFromZero(1).tDate = "1/1/2024" : aFromZero(1).tType = "Child Support:S" : aFromZero(1).tSortLevel = 2
+        aFromZero(2).tDate = "2/1/2024" : aFromZero(2).tType = "Rate Change:C" : aFromZero(2).tSortLevel = 1
+        SortTRArrayData(aFromZero)
+        Assert.Equal({"Child Support:S", "Payment:P", "Rate Change:C"}, aFromZero.Select(Function(t) t.tType))
+        ' A sort that fails returns False instead of retrying forever.
+        Dim aNone() As modArMstr_Generic.JudgmentInfo = Nothing
+        Assert.False(SortJArrayData(aNone))
     End Sub
 
     <Fact>

@@ -70,8 +70,8 @@ Public Class StartupTests
         Dim a1 As String = "", a2 As String = "", a3 As String = ""
         ParseCommandLine("case.AM8 /T", n, a1, a2, a3)
         Assert.Equal({"2", "case.AM8", "/T", ""}, {CStr(n), a1, a2, a3})
-        ParseCommandLine("a  b", n, a1, a2, a3)
-        Assert.Equal({"2", "a", "", "b"}, {CStr(n), a1, a2, a3})
+        ParseCommandLine(" a  b", n, a1, a2, a3)
+        Assert.Equal({"2", "a", "b", ""}, {CStr(n), a1, a2, a3})
         ParseCommandLine("a b c d", n, a1, a2, a3)
         Assert.Equal({"3", "a", "b", "c"}, {CStr(n), a1, a2, a3})
     End Sub
