@@ -254,8 +254,8 @@ Partial Module modArMstr_Generic
         Call RefreshAllfieldsFromF1Book()
 
         ' This line is reached even after errors handled above, because the handler resumes rather
-        ' than exiting; only a file that was there to read counts as opened.
-        bDidntOpenFile = Not System.IO.File.Exists(fname)
+        ' than exiting; only a file the reader was opened on counts as opened.
+        bDidntOpenFile = MyReader Is Nothing
 
         Call writeLogItem("Exiting getARdatafromfile - bDidntOpenFile = " & bDidntOpenFile, False)
 
