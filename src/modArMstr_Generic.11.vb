@@ -9,8 +9,8 @@ Partial Module modArMstr_Generic
         Dim nUbound As Short 'childsupport
         Dim mUbound As Short 'mso
         Dim oUbound As Short 'alimony
-        Dim arrAlimony() As JudgmentInfo
-        Dim arrAlimony2() As JudgmentInfo
+        Dim arrMSO() As JudgmentInfo
+        Dim arrChildSupport() As JudgmentInfo
         Dim strVariableName As String = ""
         Dim strValue As String = ""
         Dim strValue2 As String = ""
@@ -32,8 +32,8 @@ Partial Module modArMstr_Generic
         nUbound = 0
         mUbound = 0
 
-        ReDim arrAlimony(mUbound)
-        ReDim arrAlimony2(nUbound)
+        ReDim arrMSO(mUbound)
+        ReDim arrChildSupport(nUbound)
 
         Dim pUbound As Short 'adjustments
         Dim qUbound As Short 'regpayment
@@ -64,13 +64,13 @@ Partial Module modArMstr_Generic
 
         ' Index 0 of every array is the column-caption row, so file rows start at index 1 and
         ' sorting and grid filling must keep row 0 first.
-        arrAlimony2(0).jDate = "Date"
-        arrAlimony2(0).jAmount = "Amount"
-        arrAlimony2(0).jFrequency = "Frequency"
+        arrChildSupport(0).jDate = "Date"
+        arrChildSupport(0).jAmount = "Amount"
+        arrChildSupport(0).jFrequency = "Frequency"
 
-        arrAlimony(0).jDate = "Date"
-        arrAlimony(0).jAmount = "Amount"
-        arrAlimony(0).jFrequency = "Frequency"
+        arrMSO(0).jDate = "Date"
+        arrMSO(0).jAmount = "Amount"
+        arrMSO(0).jFrequency = "Frequency"
 
         arrDSO(0).jDate = "Date"
         arrDSO(0).jAmount = "Amount"
@@ -144,19 +144,19 @@ Partial Module modArMstr_Generic
                                 strValue2 = currentRow(2)
                                 strValue3 = currentRow(3)
                                 nUbound = nUbound + 1
-                                ReDim Preserve arrAlimony2(nUbound)
-                                arrAlimony2(nUbound).jDate = strValue
-                                arrAlimony2(nUbound).jAmount = strValue2
-                                arrAlimony2(nUbound).jFrequency = strValue3
+                                ReDim Preserve arrChildSupport(nUbound)
+                                arrChildSupport(nUbound).jDate = strValue
+                                arrChildSupport(nUbound).jAmount = strValue2
+                                arrChildSupport(nUbound).jFrequency = strValue3
                             Case "MSO"
                                 strValue = currentRow(1)
                                 strValue2 = currentRow(2)
                                 strValue3 = currentRow(3)
                                 mUbound = mUbound + 1
-                                ReDim Preserve arrAlimony(mUbound)
-                                arrAlimony(mUbound).jDate = strValue
-                                arrAlimony(mUbound).jAmount = strValue2
-                                arrAlimony(mUbound).jFrequency = strValue3
+                                ReDim Preserve arrMSO(mUbound)
+                                arrMSO(mUbound).jDate = strValue
+                                arrMSO(mUbound).jAmount = strValue2
+                                arrMSO(mUbound).jFrequency = strValue3
                             Case "DSO"
                                 strValue = currentRow(1)
                                 strValue2 = currentRow(2)
@@ -220,13 +220,13 @@ Partial Module modArMstr_Generic
 
         ' A failed sort does not block filling the grid; it is filled in whatever order the array
         ' holds.
-        If SortJArrayData(arrAlimony2) = False Then
+        If SortJArrayData(arrChildSupport) = False Then
         End If
-        Call RePopulateJGridfromArray(My.Forms.frmMainForm.flexchildsupport, arrAlimony2)
+        Call RePopulateJGridfromArray(My.Forms.frmMainForm.flexchildsupport, arrChildSupport)
 
-        If SortJArrayData(arrAlimony) = False Then
+        If SortJArrayData(arrMSO) = False Then
         End If
-        Call RePopulateJGridfromArray(My.Forms.frmMainForm.flexMSO, arrAlimony)
+        Call RePopulateJGridfromArray(My.Forms.frmMainForm.flexMSO, arrMSO)
 
         If SortJArrayData(arrDSO) = False Then
         End If

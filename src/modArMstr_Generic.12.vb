@@ -30,15 +30,15 @@ Partial Module modArMstr_Generic
         ' A missing ApplySettings key reads as 0, so preferences are applied by default.
         Dim applySettings As Short = GetSetting(CSC_Utilities.Get_sVersion, "Preferences", "ApplySettings", 0)
         Dim nApplyHeadings As Short
-        Dim intAppWhen As Integer
-        Dim sFilename As String
-        Dim nApplyCal As Short
+        Dim nApplyColors As Integer
+        Dim sColorToUse As String
+        Dim nApplyCreditFwd As Short
 
         ' Preferences are pushed onto the sheet only while the stored ApplySettings value is 0.
         If applySettings = 0 Then
-            GetArrearPrefs(CSC_Utilities.Get_sVersion, sFirm, sAttorney, sStAddress, sAddress2, sCityState, sPhoneNo, nShowSplash, sDefDir, sPayApp, sIntFrom, applySettings, nApplyHeadings, intAppWhen, sFilename, nApplyCal)
+            GetArrearPrefs(CSC_Utilities.Get_sVersion, sFirm, sAttorney, sStAddress, sAddress2, sCityState, sPhoneNo, nShowSplash, sDefDir, sPayApp, sIntFrom, applySettings, nApplyHeadings, nApplyColors, sColorToUse, nApplyCreditFwd)
 
-            ApplyPrefsToCurrentSheet(sFirm, sAttorney, sStAddress, sAddress2, sCityState, sPhoneNo, sPayApp, sIntFrom, nApplyCal)
+            ApplyPrefsToCurrentSheet(sFirm, sAttorney, sStAddress, sAddress2, sCityState, sPhoneNo, sPayApp, sIntFrom, nApplyCreditFwd)
 
         End If
 
@@ -225,16 +225,16 @@ Partial Module modArMstr_Generic
 
         Dim CityState, StAddress, AttorneyFirm, ADDRESS2, PhoneNo, Def_Dir As String
         Dim ApplySettings, ckShowSplash, ApplyHeadings As Short
-        Dim intAppWhen As Integer
-        Dim sFilename, PAYAPP, INTERESTFROM, Attorney As String
-        Dim ApplyCal As Short
+        Dim ApplyColors As Integer
+        Dim ColorToUse, PAYAPP, INTERESTFROM, Attorney As String
+        Dim ApplyCreditForward As Short
 
-        GetArrearPrefs(sPrefaceVersion & sPrefaceLowerVersion, AttorneyFirm, Attorney, StAddress, ADDRESS2, CityState, PhoneNo, ckShowSplash, Def_Dir, PAYAPP, INTERESTFROM, ApplySettings, ApplyHeadings, intAppWhen, sFilename, ApplyCal)
+        GetArrearPrefs(sPrefaceVersion & sPrefaceLowerVersion, AttorneyFirm, Attorney, StAddress, ADDRESS2, CityState, PhoneNo, ckShowSplash, Def_Dir, PAYAPP, INTERESTFROM, ApplySettings, ApplyHeadings, ApplyColors, ColorToUse, ApplyCreditForward)
         ' Prefs are read from the previous version's key, written under the current version, then
         ' applied, so the next start finds them under the current key.
         SaveArrearsPreferences(CSC_Utilities.Get_sVersion, AttorneyFirm, Attorney, StAddress, ADDRESS2, CityState, PhoneNo, ckShowSplash, Def_Dir, PAYAPP, INTERESTFROM, ApplySettings, ApplyHeadings)
 
-        ApplyPrefsToCurrentSheet(AttorneyFirm, Attorney, StAddress, ADDRESS2, CityState, PhoneNo, PAYAPP, INTERESTFROM, ApplyCal)
+        ApplyPrefsToCurrentSheet(AttorneyFirm, Attorney, StAddress, ADDRESS2, CityState, PhoneNo, PAYAPP, INTERESTFROM, ApplyCreditForward)
 
     End Sub
     Public Sub SaveArrearsPreferences(ByVal sVersion As String, ByVal AttorneyFirm As String, ByVal ATTORNEYNAME As String, _

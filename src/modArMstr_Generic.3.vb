@@ -275,42 +275,42 @@ ExpandPArrayToTRArrayError:
         Dim FGrid As System.Windows.Forms.Control
         Dim i As Short
         Dim j As Integer
-        Dim sPath As String
-        Dim sAgency As String
-        Dim sRuleEngine As String
-        Dim sServer As String
-        Dim sUserId As String
-        Dim sPW As String
-        Dim sDB As String
+        Dim AttorneyFirm As String
+        Dim ATTORNEYNAME As String
+        Dim StAddress As String
+        Dim ADDRESS2 As String
+        Dim CityState As String
+        Dim PhoneNo As String
+        Dim PayApplication As String
         Dim iLen As Short
-        Dim iPCnt As Short
-        Dim sFreq As String
+        Dim ckShowSplash As Short
+        Dim INTERESTFROM As String
         Dim sHoldMonth As String
         Dim iHoldDay As Short
         Dim dDate As Date
         Dim dDate1 As Date
         Dim dDate2 As Date
         Dim dAmount As Double
-        Dim sTrigger As String
+        Dim Def_directory As String
         Dim iNullDate As Short
         Dim iNullAmount As Short
         Dim iNullFreq As Short
         Dim iOvrDed As Short
         Dim iOpenItem As Short
         Dim iMoRA As Short
-        Dim sOverLap As String
+        Dim sSHEETLIMITCOL As String
         Dim iOverLap As Short
-        Dim sLookBackDays As String
-        Dim sArrCalcso As String
-        Dim sSOLOB As String
-        Dim sSOLDed As String
-        Dim sSOLPpls As String
+        Dim sDISPLAYRIGHTCOL As String
+        Dim sCOL1DIVIDER As String
+        Dim sCOL2DIVIDER As String
+        Dim sCOL3DIVIDER As String
+        Dim sCOL4DIVIDER As String
         Dim sMoRaLimit As String
         Dim sCrFwd As String
         Dim sUseBOB As String
-        Dim iRndPays As Short
-        Dim iReCalTotalArrear As Short
-        Dim sReCalArrearAmts As String
+        Dim ApplySettings As Short
+        Dim ApplyHeadings As Short
+        Dim ColorToUse As String
         Dim sCrFwdTZ As String
         Dim sWksName As String
         Dim sDefName As String
@@ -318,12 +318,12 @@ ExpandPArrayToTRArrayError:
         Dim sIntType As String
         Dim vLastRow As Object
         Dim vBaseBalance As Double
-        Dim iSortLevel As Short
-        Dim iNoOfObligors As Integer
+        Dim ApplyCreditForward As Short
+        Dim ApplyColors As Integer
         Dim iResponse As Integer
         Dim bDed As Boolean = False
-        Dim bPayPlan As Boolean = False
-        Dim bMora As Boolean = False
+        Dim bDental As Boolean = False
+        Dim bMedical As Boolean = False
         Dim bCom As Boolean = False
         Dim bBoth As Boolean = False
         Dim sState As String
@@ -364,16 +364,16 @@ ExpandPArrayToTRArrayError:
             Else
                 Call ReadJGridToArray(FGrid, jArray)
                 ' In TX, any medical or dental rows switch the report to the TZ layout. Medical
-                ' sets bMora and dental sets bPayPlan, and these decide which TZ columns stay
+                ' sets bMedical and dental sets bDental, and these decide which TZ columns stay
                 ' shown at the end.
                 If i = eJtypes.HOS Or i = eJtypes.DOS Then
                     If UBound(jArray) > 0 Then
                         If sState = "TX" Then
                             bCom = True
                             If i = eJtypes.HOS Then
-                                bMora = True
+                                bMedical = True
                             Else
-                                bPayPlan = True
+                                bDental = True
                             End If
                         End If
                     End If
@@ -415,7 +415,7 @@ ExpandPArrayToTRArrayError:
         '//----------------------------------------------
         '//  Retrieve Divider position info from ther rpt_def table in the DB
         '//----------------------------------------------
-        GetRptInfo(sOverLap, sLookBackDays, sArrCalcso, sSOLOB, sSOLDed, sSOLPpls)
+        GetRptInfo(sSHEETLIMITCOL, sDISPLAYRIGHTCOL, sCOL1DIVIDER, sCOL2DIVIDER, sCOL3DIVIDER, sCOL4DIVIDER)
         frmMainForm.F1Book1.Sheet = 7
         With frmMainForm.F1Book1
             Dim vR1, vC1, vR2, vC2 As Integer
@@ -428,7 +428,7 @@ ExpandPArrayToTRArrayError:
         Dim Tzshow, TZsuperShow As Boolean
         Tzshow = True
         TZsuperShow = True
-        ' All TZ columns are unhidden here. They are narrowed to bMora and bPayPlan only after the
+        ' All TZ columns are unhidden here. They are narrowed to bMedical and bDental only after the
         ' data is in place.
         Call SetHiddenTZColumns(Tzshow, TZsuperShow)
         Call debugprintingdeifnednames()
@@ -459,13 +459,13 @@ ExpandPArrayToTRArrayError:
         '//------------------------------------------------------
         '//  copy & paste in the last formulas used for judgments
         '//------------------------------------------------------
-        frmMainForm.F1Book1.Selection = sWksName & "!A15:" & sOverLap & "15"
+        frmMainForm.F1Book1.Selection = sWksName & "!A15:" & sSHEETLIMITCOL & "15"
         frmMainForm.F1Book1.EditCopy()
         frmMainForm.F1Book1.EnableProtection = False
         ' hRpt is the transaction count, since slot 0 is unused. Template row 15 plus hRpt - 1
         ' inserted copies gives one row per transaction.
         hRpt = UBound(TRArray)
-        frmMainForm.F1Book1.Selection = "Report!A15:" & sOverLap & "15"
+        frmMainForm.F1Book1.Selection = "Report!A15:" & sSHEETLIMITCOL & "15"
         For i = 1 To hRpt - 1
             frmMainForm.F1Book1.EditInsert(VCF150.F1ShiftTypeConstants.F1ShiftRows Or VCF150.F1ShiftTypeConstants.F1FixupAppend)
         Next i
@@ -475,9 +475,9 @@ ExpandPArrayToTRArrayError:
         '//  Retrieve the Formulas from the * Formulas section
         '//------------------------------------------
         If sWksName = "MOFORMULAS" Then
-            frmMainForm.F1Book1.Selection = sWksName & "!G14:" & sOverLap & "14"
+            frmMainForm.F1Book1.Selection = sWksName & "!G14:" & sSHEETLIMITCOL & "14"
             frmMainForm.F1Book1.EditCopy()
-            frmMainForm.F1Book1.Selection = "Report!G14:" & sOverLap & "14"
+            frmMainForm.F1Book1.Selection = "Report!G14:" & sSHEETLIMITCOL & "14"
             frmMainForm.F1Book1.EditPaste()
             frmMainForm.F1Book1.ClearClipboard()
         Else
@@ -499,7 +499,7 @@ ExpandPArrayToTRArrayError:
         frmMainForm.F1Book1.DeleteDefinedName("PAYAPP_2")
         ' Fills rows 14 through 13 + hRpt, one per transaction. For example, 5 transactions fill
         ' rows 14 to 18.
-        frmMainForm.F1Book1.Selection = "Report!$G$14:$" & sOverLap & "$" & CStr(13 + hRpt)
+        frmMainForm.F1Book1.Selection = "Report!$G$14:$" & sSHEETLIMITCOL & "$" & CStr(13 + hRpt)
         frmMainForm.F1Book1.EditCopyDown()
         frmMainForm.F1Book1.ClearClipboard()
         Application.DoEvents()
@@ -507,7 +507,7 @@ ExpandPArrayToTRArrayError:
         '//------------------------------------------
         '//  ReadIn TRARray data & copy to the report
         '//------------------------------------------
-        Call copyTransDataToReport(TRArray, sLookBackDays)
+        Call copyTransDataToReport(TRArray, sDISPLAYRIGHTCOL)
         '//------------------------------------------------------
         '//  Fill in Balance forward
         '//------------------------------------------------
@@ -521,16 +521,16 @@ ExpandPArrayToTRArrayError:
         '//------------------------------------------------------------
         '//  Set Divider line
         '//------------------------------------------------------------
-        Call SetDividerShading(UBound(TRArray) + 9 + 4, sArrCalcso, sSOLOB, sSOLDed, sSOLPpls)
+        Call SetDividerShading(UBound(TRArray) + 9 + 4, sCOL1DIVIDER, sCOL2DIVIDER, sCOL3DIVIDER, sCOL4DIVIDER)
         '//-------------------------------------------------------------
         '//  Retrieve arrear preference settings from registry
         '//-------------------------------------------------------------
         Application.DoEvents()
         ' Saved preferences are applied only when the registry value ApplySettings is 1.
-        iRndPays = CShort(GetSetting(CStr(Get_sVersion()), "Preferences", "ApplySettings", CStr(0)))
-        If iRndPays = 1 Then
-            Call GetArrearPrefs(CStr(Get_sVersion()), sPath, sAgency, sRuleEngine, sServer, sUserId, sPW, iPCnt, sTrigger, sDB, sFreq, iRndPays, iReCalTotalArrear, iNoOfObligors, sReCalArrearAmts, iSortLevel)
-            Call ApplyPrefsToCurrentSheet(sPath, sAgency, sRuleEngine, sServer, sUserId, sPW, sDB, sFreq, iSortLevel)
+        ApplySettings = CShort(GetSetting(CStr(Get_sVersion()), "Preferences", "ApplySettings", CStr(0)))
+        If ApplySettings = 1 Then
+            Call GetArrearPrefs(CStr(Get_sVersion()), AttorneyFirm, ATTORNEYNAME, StAddress, ADDRESS2, CityState, PhoneNo, ckShowSplash, Def_directory, PayApplication, INTERESTFROM, ApplySettings, ApplyHeadings, ApplyColors, ColorToUse, ApplyCreditForward)
+            Call ApplyPrefsToCurrentSheet(AttorneyFirm, ATTORNEYNAME, StAddress, ADDRESS2, CityState, PhoneNo, PayApplication, INTERESTFROM, ApplyCreditForward)
         End If
         '//----------------------------------------------------------------------------
         '//  Need to set Credit Fwd value here to insurue zero amounts when adjustment inserted
@@ -543,7 +543,7 @@ ExpandPArrayToTRArrayError:
         '//-----------------------------------------------------
         frmMainForm.F1Book1.Sheet = 7
         If bCom Then
-            Call SetHiddenTZColumns(bMora, bPayPlan)
+            Call SetHiddenTZColumns(bMedical, bDental)
         End If
         frmMainForm.F1Book1.Recalc()
         Dim pstrTemp, vPrintRange As Object
@@ -559,17 +559,17 @@ ExpandPArrayToTRArrayError:
                 End If
             Else
                 If frmMainForm.STATE.Text = "MO" Then
-                    ' sLookBackDays holds the last column letter of the short print range.
-                    pstrTemp = pstrTemp & sLookBackDays & "$"
+                    ' sDISPLAYRIGHTCOL holds the last column letter of the short print range.
+                    pstrTemp = pstrTemp & sDISPLAYRIGHTCOL & "$"
                 Else
-                    pstrTemp = pstrTemp & sLookBackDays & "$"
+                    pstrTemp = pstrTemp & sDISPLAYRIGHTCOL & "$"
                 End If
             End If
         Else
             If frmMainForm.STATE.Text = "MO" Then
-                pstrTemp = pstrTemp & sLookBackDays & "$"
+                pstrTemp = pstrTemp & sDISPLAYRIGHTCOL & "$"
             Else
-                pstrTemp = pstrTemp & sLookBackDays & "$"
+                pstrTemp = pstrTemp & sDISPLAYRIGHTCOL & "$"
             End If
         End If
         ' The print range always runs from A1 to the sheet's last used row.

@@ -7,23 +7,23 @@ Partial Module modArMstr_Generic
     Public Sub Main()
         Dim oBox, sAppPath, sLastAccess, n As Object
         Dim LastAccessDate As Date
-        Dim surr, crit, sterm, lterm, miltbl, agitbl As String
+        Dim surr, crit, sterm, lterm, PayApplication, INTERESTFROM As String
         Dim line As String
         Dim service, retire, civilian, general As String
         Dim officer() As String
         Dim enlisted() As String
-        Dim Indyear, bfact, i As Short
-        Dim BEdt As Integer
-        Dim StartYear As String
-        Dim lineCount, result As Short
-        Dim wBtmp As String
-        Dim CBtmp As String
-        Dim MaxLines, defCSC, def_id, bln_AppName As String
-        Dim prevDeknow As Short
+        Dim ApplyCreditForward, bfact, i As Short
+        Dim ApplyColors As Integer
+        Dim ColorToUse As String
+        Dim ApplyHeadings, ApplySettings As Short
+        Dim AttorneyFirm As String
+        Dim ATTORNEYNAME As String
+        Dim StAddress, ADDRESS2, CityState, PhoneNo As String
+        Dim ckShowSplash As Short
         Dim tstr2 As String
         Dim msg As String
         Dim CTmp As String
-        Dim gentit As String
+        Dim Def_directory As String
         Dim progdef As String
         Dim sTmp As String
         Dim iTmp As Short
@@ -310,7 +310,7 @@ CheckInstall:
 
         ' -1 is the Visual Basic value of True. In that case the saved arrear preferences are
         ' applied to the sheet after it opens.
-        result = CShort(GetSetting(sVersion, "Preferences", "ApplySettings", 0))
+        ApplySettings = CShort(GetSetting(sVersion, "Preferences", "ApplySettings", 0))
 
         ' A blank or invalid beginning date is replaced with today, so the sheet has a usable
         ' start date.
@@ -349,12 +349,12 @@ CheckInstall:
 
         End If
 
-        If result = -1 Then
+        If ApplySettings = -1 Then
             ' Adding 101 makes errors in the preferences step stand apart from the plain step
             ' count in the log.
             ai = ai + 101
-            GetArrearPrefs(Get_sVersion(), wBtmp, CBtmp, MaxLines, defCSC, def_id, bln_AppName, prevDeknow, gentit, miltbl, agitbl, result, lineCount, BEdt, StartYear, Indyear)
-            ApplyPrefsToCurrentSheet(wBtmp, CBtmp, MaxLines, defCSC, def_id, bln_AppName, miltbl, agitbl, Indyear)
+            GetArrearPrefs(Get_sVersion(), AttorneyFirm, ATTORNEYNAME, StAddress, ADDRESS2, CityState, PhoneNo, ckShowSplash, Def_directory, PayApplication, INTERESTFROM, ApplySettings, ApplyHeadings, ApplyColors, ColorToUse, ApplyCreditForward)
+            ApplyPrefsToCurrentSheet(AttorneyFirm, ATTORNEYNAME, StAddress, ADDRESS2, CityState, PhoneNo, PayApplication, INTERESTFROM, ApplyCreditForward)
 
         End If
 

@@ -15,7 +15,7 @@ Partial Module modArMstr_Generic
     ''' </summary>
     ''' <param name="MSFlexgrid">The grid on which we are working</param>
     Public Sub SetEntryBoxTAB2(ByRef MSFlexgrid As Windows.Forms.DataGridView)
-        Dim h As Integer, w As Integer
+        Dim iLeft As Integer, iTop As Integer
 
         ' Any error is logged and execution resumes at the next statement. An entry box can
         ' therefore still be shown even if one of the sizing or positioning steps failed.
@@ -27,7 +27,7 @@ Partial Module modArMstr_Generic
 
         Dim iSkipCol As Integer, iAppendCol As Integer
 
-        h = 0 : w = 0
+        iLeft = 0 : iTop = 0
 
         'only do something if the row selected is >= 0
         If MSFlexgrid.CurrentCell.RowIndex < 0 Then Exit Sub
@@ -70,11 +70,11 @@ Partial Module modArMstr_Generic
             End If
 
             'Position it in correct location.
-            GetCellLocation(MSFlexgrid, h, w)
+            GetCellLocation(MSFlexgrid, iLeft, iTop)
 
             'new settings
-            frmMainForm.GTMaskDate2.Left = h
-            frmMainForm.GTMaskDate2.Top = w
+            frmMainForm.GTMaskDate2.Left = iLeft
+            frmMainForm.GTMaskDate2.Top = iTop
             frmMainForm.GTMaskDate2.Font = New System.Drawing.Font("Arial", 10)
 
 
@@ -117,9 +117,9 @@ Partial Module modArMstr_Generic
                 frmMainForm.GTMaskNum2.Width = MSFlexgrid.GetCellDisplayRectangle(MSFlexgrid.CurrentCell.ColumnIndex, MSFlexgrid.CurrentCell.RowIndex, False).Width
             End If
 
-            GetCellLocation(MSFlexgrid, h, w)
-            frmMainForm.GTMaskNum2.Left = h
-            frmMainForm.GTMaskNum2.Top = w
+            GetCellLocation(MSFlexgrid, iLeft, iTop)
+            frmMainForm.GTMaskNum2.Left = iLeft
+            frmMainForm.GTMaskNum2.Top = iTop
             frmMainForm.GTMaskNum2.Font = New System.Drawing.Font("Arial", 10)
             'fill it with the data from the cell
             If Not IsNumeric(MSFlexgrid.CurrentCell.Value) Then
@@ -253,16 +253,16 @@ L1:
     End Sub
 
     Public Sub OpenARFile(Optional ByRef FileName As String = "")
-        Dim FileExists As Boolean, ErrorMsg As String
+        Dim bDidntOpenFile As Boolean, ErrorMsg As String
         Dim g_sVersion As String, g_sFullVersionName As String
 
-        Dim STabIndex As Short, SIHeader As String, SIFooter As String
-        Dim SIPageXOrder As String, SIPageYOrder As String, SaveType As String
-        Dim ShowSavePrompt As Short, SBRows As Integer, SBColumns As String, SBName As String
-        Dim STurnOff As String, SAdjStartCell As String, SPaymentStartCell As String
+        Dim ckShowSplash As Short, AttorneyFirm As String, ATTORNEYNAME As String
+        Dim StAddress As String, ADDRESS2 As String, Def_directory As String
+        Dim ApplyHeadings As Short, ApplyColors As Integer, ColorToUse As String, INTERESTFROM As String
+        Dim PayApplication As String, CityState As String, PhoneNo As String
         Dim Holdfilename As String
-        Dim ApplyPrefs As Short
-        Dim STurnWhat As Short
+        Dim ApplySettings As Short
+        Dim ApplyCreditForward As Short
 
         g_sVersion = GARVANEX_Utilities.Get_sVersion()
 
@@ -321,11 +321,11 @@ L1:
             'the call now simply flips the contents of
             'the arraymst into the structure used by the old program (prior to having
             'two dimensions)
-            getARdatafromfile(Holdfilename, FileExists)
+            getARdatafromfile(Holdfilename, bDidntOpenFile)
 
             ' A True value from getARdatafromfile leads to the "not opened" message and default
             ' values.
-            If FileExists Then
+            If bDidntOpenFile Then
                 'the file was not opened
                 'the default values will be placed in all of the necessary locations
                 ErrorMsg = "The file " & Holdfilename & " wasn't opened, therefore " & _
@@ -372,7 +372,7 @@ L1:
             'Set our ValidFile = to TRUE because the file was bad.
             'therefore we want to now display the information that is found
             'in our arraymst or in defaultrr
-            FileExists = True
+            bDidntOpenFile = True
         End If
 
         'make sure that the modified flag is set to FALSE here
@@ -381,15 +381,13 @@ L1:
 L0:
         ' The default of 0 means preferences are applied to the sheet only after the setting has
         ' been saved as 1.
-        ApplyPrefs = GetSetting(g_sVersion, "Preferences", "ApplySettings", 0)
-        If ApplyPrefs = 1 Then 'apply settings to current sheet
+        ApplySettings = GetSetting(g_sVersion, "Preferences", "ApplySettings", 0)
+        If ApplySettings = 1 Then 'apply settings to current sheet
 
             'Here we apply the settings
-            'Using the 1st 6 settings here we set the printed margins
-            GetArrearPrefs(GARVANEX_Utilities.Get_sVersion(), SIHeader, SIFooter, SIPageXOrder, SIPageYOrder, SAdjStartCell, SPaymentStartCell, STabIndex, SaveType, STurnOff, SBName, ApplyPrefs, ShowSavePrompt, SBRows, SBColumns, STurnWhat)
-            'all settings include headers - footers - xy order - start cells - page xorder- page y order - turn off
-            'returns global current value arrays - currentsheetnum - printareanum
-            ApplyPrefsToCurrentSheet(SIHeader, SIFooter, SIPageXOrder, SIPageYOrder, SAdjStartCell, SPaymentStartCell, STurnOff, SBName, STurnWhat)
+            'The saved attorney, address, payment application, interest and credit forward settings go into the sheet
+            GetArrearPrefs(GARVANEX_Utilities.Get_sVersion(), AttorneyFirm, ATTORNEYNAME, StAddress, ADDRESS2, CityState, PhoneNo, ckShowSplash, Def_directory, PayApplication, INTERESTFROM, ApplySettings, ApplyHeadings, ApplyColors, ColorToUse, ApplyCreditForward)
+            ApplyPrefsToCurrentSheet(AttorneyFirm, ATTORNEYNAME, StAddress, ADDRESS2, CityState, PhoneNo, PayApplication, INTERESTFROM, ApplyCreditForward)
         End If
 
         'reset the VTS settings so we don't get into

@@ -62,7 +62,7 @@ Partial Module modArMstr_Generic
         Dim USERFILELIST As String
         Dim sText As String
         Dim upd As Boolean
-        Dim bConvertStatus As Boolean
+        Dim bDidntOpenFile As Boolean
         Dim xx As Short
 
         Dim sCurrentFilename As String
@@ -96,14 +96,14 @@ Partial Module modArMstr_Generic
                     If (xx = CType(vbYes, Short)) Then
                         upd = False
                         saveARFile(upd)
-                        getARdatafromfile(USERFILELIST, bConvertStatus)
-                        If bConvertStatus = False Then
+                        getARdatafromfile(USERFILELIST, bDidntOpenFile)
+                        If bDidntOpenFile = False Then
                             ARfilelistmanage(USERFILELIST, frmMainForm)
 
                         End If
                     ElseIf (xx = CType(vbNo, Short)) Then
-                        getARdatafromfile(USERFILELIST, bConvertStatus)
-                        If bConvertStatus = False Then
+                        getARdatafromfile(USERFILELIST, bDidntOpenFile)
+                        If bDidntOpenFile = False Then
                             ARfilelistmanage(USERFILELIST, frmMainForm)
 
                         End If
@@ -121,16 +121,16 @@ Partial Module modArMstr_Generic
                         upd = True
                         saveARFile(upd)
 
-                        getARdatafromfile(USERFILELIST, bConvertStatus)
-                        If bConvertStatus = False Then
+                        getARdatafromfile(USERFILELIST, bDidntOpenFile)
+                        If bDidntOpenFile = False Then
                             ARfilelistmanage(USERFILELIST, frmMainForm)
 
                         End If
 
 
                     ElseIf (xx = CType(vbNo, Short)) Then
-                        getARdatafromfile(USERFILELIST, bConvertStatus)
-                        If bConvertStatus = False Then
+                        getARdatafromfile(USERFILELIST, bDidntOpenFile)
+                        If bDidntOpenFile = False Then
                             ARfilelistmanage(USERFILELIST, frmMainForm)
 
                         End If
@@ -143,8 +143,8 @@ Partial Module modArMstr_Generic
 
                 End If
             Else
-                getARdatafromfile(USERFILELIST, bConvertStatus)
-                If bConvertStatus = False Then
+                getARdatafromfile(USERFILELIST, bDidntOpenFile)
+                If bDidntOpenFile = False Then
                     ARfilelistmanage(USERFILELIST, frmMainForm)
 
                 End If

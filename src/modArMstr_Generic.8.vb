@@ -291,13 +291,13 @@ SvArrearPrefs_err:
 		Dim rtnval, errl As Object
 		Dim reply As System.Windows.Forms.DialogResult
 		Dim iNFile As Short
-		Dim sFileName, gsGrossHeading, gsHeadingRightJ As String
+		Dim sFileName, sPrintFooter, sPrintHeader As String
 		Dim strShortVersion As String
 		Dim strFullVersionName As String
 		strShortVersion = CSC_Utilities.Get_sVersion()
 		strFullVersionName = CSC_Utilities.Get_sFullVersionName("")
-		gsGrossHeading = GetSetting(CSC_Utilities.Get_sVersion(), "Preferences", "PrintFooter", "")
-		gsHeadingRightJ = GetSetting(CSC_Utilities.Get_sVersion(), "Preferences", "PrintHeader", "")
+		sPrintFooter = GetSetting(CSC_Utilities.Get_sVersion(), "Preferences", "PrintFooter", "")
+		sPrintHeader = GetSetting(CSC_Utilities.Get_sVersion(), "Preferences", "PrintHeader", "")
 		sFileName = ""
 		
 		If resave = False Then
@@ -355,19 +355,19 @@ SvArrearPrefs_err:
 		
 		Try
 			
-			Dim jData1(), jData2(), jData3(), jData4(), jData5(), jData6() As JudgmentInfo
-			Dim aData1() As PaymentInfo
+			Dim arrAlim(), arrChildSupport(), arrMSO(), arrDSO(), arrAdj(), arrReg() As JudgmentInfo
+			Dim arrPayments() As PaymentInfo
 			
 			'Copy judgment array data from the grids to our arrays.
-			ReadJGridToArray(frmMainForm.FlexAlimony, jData1)
-			ReadJGridToArray(frmMainForm.flexchildsupport, jData2)
-			ReadJGridToArray(frmMainForm.flexMSO, jData3)
-			ReadJGridToArray(frmMainForm.flexDSO, jData4)
-			ReadJGridToArray(frmMainForm.FlexAdjustment, jData5)
-			ReadJGridToArray(frmMainForm.FlexRegPayment, jData6)
+			ReadJGridToArray(frmMainForm.FlexAlimony, arrAlim)
+			ReadJGridToArray(frmMainForm.flexchildsupport, arrChildSupport)
+			ReadJGridToArray(frmMainForm.flexMSO, arrMSO)
+			ReadJGridToArray(frmMainForm.flexDSO, arrDSO)
+			ReadJGridToArray(frmMainForm.FlexAdjustment, arrAdj)
+			ReadJGridToArray(frmMainForm.FlexRegPayment, arrReg)
 			
 			'Copy payment array data from the grid to our array.
-			ReadPGridToArray(frmMainForm.FlexPayment, aData1, 5)
+			ReadPGridToArray(frmMainForm.FlexPayment, arrPayments, 5)
 			
 			' The grids are read into arrays before the file is opened. Opening for Output empties
 			' an existing file, so a failure while reading leaves the old file as it was.
@@ -378,21 +378,21 @@ SvArrearPrefs_err:
 			' header records and labelled sections below is the layout of the file.
 			WriteLine(iNFile, "VERSION", My.Application.Info.Version.Major & "." & My.Application.Info.Version.Minor & "." & My.Application.Info.Version.Revision & " - MR" & BSREgSettings.GetBSSetting(CSC_Utilities.Get_sVersion(), "Preferences", "CurMaintRel", "unknown"))
 			WriteLine(iNFile, "STATEDATE", strShortVersion)
-			WriteLine(iNFile, "FOOTER", gsGrossHeading)
-			WriteLine(iNFile, "HEADER", gsHeadingRightJ)
+			WriteLine(iNFile, "FOOTER", sPrintFooter)
+			WriteLine(iNFile, "HEADER", sPrintHeader)
 			
 			' We organize the spread and then start saving the actual 'data' we started with...
 			SaveDefNameData(iNFile)
 			
-			SaveJArrayToFile(jData1, iNFile, "Alimony")
-			SaveJArrayToFile(jData2, iNFile, "ChildSupport")
-			SaveJArrayToFile(jData3, iNFile, "MSO")
-			SaveJArrayToFile(jData4, iNFile, "DSO")
-			SaveJArrayToFile(jData5, iNFile, "Adjustment")
-			SaveJArrayToFile(jData6, iNFile, "RegPayment")
+			SaveJArrayToFile(arrAlim, iNFile, "Alimony")
+			SaveJArrayToFile(arrChildSupport, iNFile, "ChildSupport")
+			SaveJArrayToFile(arrMSO, iNFile, "MSO")
+			SaveJArrayToFile(arrDSO, iNFile, "DSO")
+			SaveJArrayToFile(arrAdj, iNFile, "Adjustment")
+			SaveJArrayToFile(arrReg, iNFile, "RegPayment")
 			
 			'Save the payment array data.
-			SavePArrayToFile(aData1, iNFile, "Payment")
+			SavePArrayToFile(arrPayments, iNFile, "Payment")
 			
 			FileClose(iNFile)
 			
