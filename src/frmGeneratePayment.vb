@@ -72,7 +72,7 @@ Friend Class frmGeneratePayment
 				
 				ReDim transArray(0)
                 ' z0 is never assigned, so it passes the default Date value.
-                ExpandJArrayToTRArray(JudgmentArray, transArray, 5, CDate(gtnEndDate.TextDisplay), z0)
+                ExpandJArrayToTRArray(JudgmentArray, transArray, eJtypes.Paym, CDate(gtnEndDate.TextDisplay), z0)
 				
 				
 				For TransCnt = 0 To UBound(transArray)

@@ -412,7 +412,7 @@ Err_GetColortoAltWith:
         On Error GoTo Err_GetInterestApplication
 
         lFILEoldSHEET = frmMainForm.F1Book1.Sheet
-        frmMainForm.F1Book1.Sheet = 2
+        frmMainForm.F1Book1.Sheet = cSTATEDATASHEET
         COLNUM = 1
         newrow = 1
         ' Searches column 2 of sheet 2 from row 2 to the last row for the state abbreviation.

@@ -347,25 +347,25 @@ Partial Module modArMstr_Generic
             'by time they reach this function, code for issue added July 1, 2006
             'new code to insure date is produced as part of text wherever string exists for ACT area
             If IsDate(TransArray(iCount).tDate) = True Then
-                frmMainForm.F1Book1.set_EntryRC(iCount + 13, 2, CDate(TransArray(iCount).tDate))
+                frmMainForm.F1Book1.set_EntryRC(iCount + 13, cDATECOL, CDate(TransArray(iCount).tDate))
             Else
-                frmMainForm.F1Book1.set_EntryRC(iCount + 13, 2, TransArray(iCount).tDate)
+                frmMainForm.F1Book1.set_EntryRC(iCount + 13, cDATECOL, TransArray(iCount).tDate)
             End If
             sPARAMTYPE = Right(TransArray(iCount).tType, 1)
             'should be R, A, or P, the last character of tType
 
-            frmMainForm.F1Book1.set_TextRC(iCount + 13, 3, Left(TransArray(iCount).tType, Len(TransArray(iCount).tType) - 2))
+            frmMainForm.F1Book1.set_TextRC(iCount + 13, cITEMTYPECOL, Left(TransArray(iCount).tType, Len(TransArray(iCount).tType) - 2))
             ' Codes P, R and A go to column 5, with A negated. Every other type goes to column 4.
             If sPARAMTYPE = "P" Or sPARAMTYPE = "R" Or sPARAMTYPE = "A" Then
                 If sPARAMTYPE = "A" Then
                     ' "#0.00" rounds to two decimals and keeps a leading zero, so 0.5 is written
                     ' as 0.50.
-                    frmMainForm.F1Book1.set_NumberRC(iCount + 13, 5, VB6.Format((TransArray(iCount).tAmount * -1), "#0.00"))
+                    frmMainForm.F1Book1.set_NumberRC(iCount + 13, cAMTPAIDCOL, VB6.Format((TransArray(iCount).tAmount * -1), "#0.00"))
                 Else
-                    frmMainForm.F1Book1.set_NumberRC(iCount + 13, 5, VB6.Format((TransArray(iCount).tAmount), "#0.00"))
+                    frmMainForm.F1Book1.set_NumberRC(iCount + 13, cAMTPAIDCOL, VB6.Format((TransArray(iCount).tAmount), "#0.00"))
                 End If
             Else
-                frmMainForm.F1Book1.set_NumberRC(iCount + 13, 4, VB6.Format((TransArray(iCount).tAmount), "#0.00"))
+                frmMainForm.F1Book1.set_NumberRC(iCount + 13, cAMTDUECOL, VB6.Format((TransArray(iCount).tAmount), "#0.00"))
             End If
             frmMainForm.F1Book1.SetSelection(iCount + 13, 2, iCount + 13, iCol)
             If highlightSetting Then

@@ -416,7 +416,7 @@ ExpandPArrayToTRArrayError:
         '//  Retrieve Divider position info from ther rpt_def table in the DB
         '//----------------------------------------------
         GetRptInfo(sSHEETLIMITCOL, sDISPLAYRIGHTCOL, sCOL1DIVIDER, sCOL2DIVIDER, sCOL3DIVIDER, sCOL4DIVIDER)
-        frmMainForm.F1Book1.Sheet = 7
+        frmMainForm.F1Book1.Sheet = cREPORTWORKSHEET
         With frmMainForm.F1Book1
             Dim vR1, vC1, vR2, vC2 As Integer
             vR1 = 1
@@ -436,7 +436,7 @@ ExpandPArrayToTRArrayError:
         frmMainForm.F1Book1.ClearClipboard()
         frmMainForm.F1Book1.Selection = frmMainForm.F1Book1.DefinedName(sDefName)
         frmMainForm.F1Book1.EditCopy()
-        frmMainForm.F1Book1.Sheet = 7
+        frmMainForm.F1Book1.Sheet = cREPORTWORKSHEET
         frmMainForm.F1Book1.Selection = "A1"
         ' Protection stays off until the formulas are filled down, and is turned back on after
         ' that.
@@ -513,7 +513,7 @@ ExpandPArrayToTRArrayError:
         '//------------------------------------------------
         vBaseBalance = NZ(frmMainForm.BALANCEFORWARD.Text, 0)
         ' Row 13 sits directly above the first transaction row and carries the beginning date.
-        frmMainForm.F1Book1.TextRC(13, 2) = VB6.Format(frmMainForm.BEGINNINGDATE.Text, "m/d/yyyy")
+        frmMainForm.F1Book1.TextRC(13, cDATECOL) = VB6.Format(frmMainForm.BEGINNINGDATE.Text, "m/d/yyyy")
         '//-----------------------------------------------------
         '//  Add in Judgment data
         '//-----------------------------------------------------
@@ -541,7 +541,7 @@ ExpandPArrayToTRArrayError:
         '//-----------------------------------------------------
         '//  Recalc and build up arrear array info
         '//-----------------------------------------------------
-        frmMainForm.F1Book1.Sheet = 7
+        frmMainForm.F1Book1.Sheet = cREPORTWORKSHEET
         If bCom Then
             Call SetHiddenTZColumns(bMedical, bDental)
         End If

@@ -88,7 +88,7 @@ Partial Module modArMstr_Generic
 		Dim lMatchCount As Integer
 		Dim lRow As Integer
 		lActiveSheet = frmMainForm.F1Book1.Sheet
-		frmMainForm.F1Book1.Sheet = 2
+		frmMainForm.F1Book1.Sheet = cSTATEDATASHEET
 		Dim iCol As Integer
 		Dim iStartCol As Integer
 		iStartCol = 1
@@ -118,7 +118,7 @@ L0:
 		Dim lRow As Integer
 		Dim lActiveSheet As Integer
 		lActiveSheet = frmMainForm.F1Book1.Sheet
-		frmMainForm.F1Book1.Sheet = 2
+		frmMainForm.F1Book1.Sheet = cSTATEDATASHEET
 		Dim iCol As Integer
 		Dim iStartCol As Integer
 		iStartCol = 1
@@ -141,7 +141,7 @@ L0:
 		Dim lMatchCount As Integer
 		Dim lActiveSheet As Integer
 		lActiveSheet = frmMainForm.F1Book1.Sheet
-		frmMainForm.F1Book1.Sheet = 2
+		frmMainForm.F1Book1.Sheet = cSTATEDATASHEET
 		' Index 0 is never filled; names sit at 1..n. If the state is not found, UBound stays 0.
 		ReDim sColNames(0)
 		Dim iCol As Integer
@@ -190,7 +190,7 @@ L0:
         gbStateRateExists = True
         CSC_Utilities.writeLogItem("Entering GetStateRateData- StateName = " & StateName, False)
 
-        frmMainForm.F1Book1.Sheet = 8
+        frmMainForm.F1Book1.Sheet = cRATEWORKSHEET
         iCol = 1
         iRow = 1
 
@@ -239,7 +239,7 @@ L0:
         iEC = 4
         ' Rates cover columns A–D from row 2, e.g. SelEndRow 30 gives "Interest!$A$2:$D$30".
         rngText = "Interest!$A$2:$D$" & CStr(iER)
-        frmMainForm.F1Book1.Sheet = 8
+        frmMainForm.F1Book1.Sheet = cRATEWORKSHEET
 
         'Copies the rates
         frmMainForm.F1Book1.CopyRange(iSC, iESR, iER, iEC, iSS, iSC, iESR, iER, iEC)
@@ -250,7 +250,7 @@ L0:
         frmMainForm.F1Book1.set_DefinedName("Rate", rngText)
 
         ' Both the success path and the error path leave sheet 7 active.
-        frmMainForm.F1Book1.Sheet = 7
+        frmMainForm.F1Book1.Sheet = cREPORTWORKSHEET
         System.Windows.Forms.Application.DoEvents()
         Exit Sub
 L0:
@@ -258,7 +258,7 @@ L0:
         If frmMainForm.STATE.Text <> "FIXED" And frmMainForm.STATE.Text <> "ZERO" Then
             MsgBox("Interest Rate data for the state " & StateName & " was not found in the database. Interest Rates will not be correct.", MsgBoxStyle.Critical, "Interest Rate Error")
         End If
-        frmMainForm.F1Book1.Sheet = 7
+        frmMainForm.F1Book1.Sheet = cREPORTWORKSHEET
         ' Fallback: Rate and StateText are pointed at single rows AA2:AD2 and AA3:AD3, so formulas
         ' using these names still resolve.
         rngText = "Interest!$AA$2:$AD$2"
@@ -329,7 +329,7 @@ L0:
         ' This variant copies only columns A–C. It shows the error message for every state,
         ' including FIXED and ZERO.
         rngText = "Interest!$A$2:$C$" & CStr(i)
-        frmMainForm.F1Book1.Sheet = 8
+        frmMainForm.F1Book1.Sheet = cRATEWORKSHEET
         'Copies the rates
         frmMainForm.F1Book1.CopyRange(k, l, h, p, iSS, j, m, i, n)
         'found out it need to refresh
@@ -337,11 +337,11 @@ L0:
         System.Windows.Forms.Application.DoEvents()
         'puts the rate name into the Rate spreadsheet
         frmMainForm.F1Book1.set_DefinedName("Rate", rngText)
-        frmMainForm.F1Book1.Sheet = 7
+        frmMainForm.F1Book1.Sheet = cREPORTWORKSHEET
         System.Windows.Forms.Application.DoEvents()
         Exit Sub
 L0:
-        frmMainForm.F1Book1.Sheet = 7
+        frmMainForm.F1Book1.Sheet = cREPORTWORKSHEET
         MsgBox("Interest Rate date for the state " & StateName & " was not in the database. Interest Rates will not be correct.", MsgBoxStyle.Critical, "Interest Rate Error")
         System.Windows.Forms.Application.DoEvents()
     End Sub

@@ -39,9 +39,9 @@ Partial Module modArMstr_Generic
                     'Add valus to the array
                     PArray(nIncremen).pDate = .Rows(i).Cells(1).Value
                     PArray(nIncremen).pAmount = .Rows(i).Cells(2).Value
-                    If nType = 4 Then
+                    If nType = cAdjustment Then
                         PArray(nIncremen).pType = .Rows(i).Cells(3).Value
-                    ElseIf nType = 5 Then
+                    ElseIf nType = cPayment Then
                         PArray(nIncremen).pType = "Payment"
                     Else
                         PArray(nIncremen).pType = ""
@@ -152,8 +152,7 @@ Partial Module modArMstr_Generic
             ' Reached after Yes, No or no prompt, even if the new file failed to load.
             gbModified = False
         Else
-            ' 1 + 48 is OK/Cancel with an exclamation icon.
-            xx = MsgBox(USERFILELIST & vbCr & "File does not Exist. Unable to open file", CType(1 + 48, MsgBoxStyle), sFullVersionname + "Open file")
+            xx = MsgBox(USERFILELIST & vbCr & "File does not Exist. Unable to open file", MsgBoxStyle.OkCancel + MsgBoxStyle.Exclamation, sFullVersionname + "Open file")
         End If
 
         refreshTab()
@@ -482,7 +481,7 @@ BadMaint:
         writeLogItem("Entering SortPaymentTabGrids", False)
 
         ' nType 5 tags every payment row as "Payment".
-        ReadPGridToArray(frmMainForm.FlexPayment, APArray, 5)
+        ReadPGridToArray(frmMainForm.FlexPayment, APArray, cPayment)
         If SortPArrayData(APArray) = False Then
 
         End If

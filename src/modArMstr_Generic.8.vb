@@ -367,7 +367,7 @@ SvArrearPrefs_err:
 			ReadJGridToArray(frmMainForm.FlexRegPayment, arrReg)
 			
 			'Copy payment array data from the grid to our array.
-			ReadPGridToArray(frmMainForm.FlexPayment, arrPayments, 5)
+			ReadPGridToArray(frmMainForm.FlexPayment, arrPayments, cPayment)
 			
 			' The grids are read into arrays before the file is opened. Opening for Output empties
 			' an existing file, so a failure while reading leaves the old file as it was.
