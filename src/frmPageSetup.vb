@@ -19,16 +19,16 @@ Friend Class frmPageSetup
 
         ' The version string is the settings application name, so each version keeps its own text.
         ' Key names must match those read on load.
-        SaveSetting(CStr(Get_sVersion()), "Preferences", "PrintHeader", PageHeader(0).Text)
-        SaveSetting(CStr(Get_sVersion()), "Preferences", "PrintFooter", PageFooter(0).Text)
+        SaveSetting(Get_sVersion(), "Preferences", "PrintHeader", PageHeader(0).Text)
+        SaveSetting(Get_sVersion(), "Preferences", "PrintFooter", PageFooter(0).Text)
         Me.Close()
     End Sub
 
     Private Sub frmPageSetup_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         ' Empty default leaves the box blank when nothing is saved yet.
-        PageHeader(0).Text = GetSetting(CStr(Get_sVersion()), "Preferences", "PrintHeader", "")
-        PageFooter(0).Text = GetSetting(CStr(Get_sVersion()), "Preferences", "PrintFooter", "")
+        PageHeader(0).Text = GetSetting(Get_sVersion(), "Preferences", "PrintHeader", "")
+        PageFooter(0).Text = GetSetting(Get_sVersion(), "Preferences", "PrintFooter", "")
 
     End Sub
 

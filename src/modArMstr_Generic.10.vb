@@ -168,7 +168,6 @@ Partial Module modArMstr_Generic
     ''' </summary>
     Public Sub ResetGridSize()
         Call writeLogItem("Entering ResetGridSize", False)
-        Dim DTemp As String
 		
 		Select Case frmMainForm.SSTab1.SelectedIndex
 			Case 1 'financials

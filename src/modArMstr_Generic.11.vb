@@ -117,10 +117,10 @@ Partial Module modArMstr_Generic
                                 strValue = currentRow(1)
                                 ' Header and footer go to the user's saved preferences under the
                                 ' version key, so they outlast this case file.
-                                SaveSetting(CStr(Get_sVersion()), "Preferences", "PrintFooter", strValue)
+                                SaveSetting(Get_sVersion(), "Preferences", "PrintFooter", strValue)
                             Case "HEADER"
                                 strValue = currentRow(1)
-                                SaveSetting(CStr(Get_sVersion()), "Preferences", "PrintHeader", strValue)
+                                SaveSetting(Get_sVersion(), "Preferences", "PrintHeader", strValue)
                             Case "STATE"
                                 If currentRow(1) = "TZ" Then currentRow(1) = "TX"
                                 strValue = currentRow(1)

@@ -225,7 +225,6 @@ Partial Module modArMstr_Generic
         ' Populates parent form with cell location based
         ' on the selected cell of the grid.
 
-        Dim mpLeft As Integer '10/31/2006 Type changed from long to address numeric type mismatch runtime error
 
         ' GetCellDisplayRectangle is empty for a cell scrolled out of view, so this Top is 0 and
         ' the check below applies.
@@ -247,7 +246,6 @@ Partial Module modArMstr_Generic
     Public Sub DeleteGridRow(ByRef Flexgrid As DataGridView, ByRef iRow As Short)
         WriteLogItem("Entering DeleteGridRow iRow = " & iRow, False)
         Dim i As Object
-        Dim j As Integer
         Dim iCount As Object
         i = Flexgrid.Rows.Count
 
@@ -489,6 +487,5 @@ thereisanerror:
     End Function
     Public Sub CalculatorARButtonOnOff(ByRef bOn As Boolean)
         WriteLogItem("Entering CalculatorARButtonOnOff - bOn = " & bOn, False)
-        Dim tButton As Control
     End Sub
 End Module

@@ -206,8 +206,6 @@ ExpandJArrayToTRArrayError:
         Dim i As Integer
         Dim dEndOfHistory As Date
         Dim dPayDate As Date
-        Dim dEndDatetoUse As Date
-        Dim dBeginDatetoUse As Date
         Dim dPayAmount As Double
         Call writeLogItem("Entering ExpandPArrayToTRArray", False)
         On Error GoTo ExpandPArrayToTRArrayError
@@ -265,8 +263,6 @@ ExpandPArrayToTRArrayError:
     ''' </summary>
     Public Sub GenerateReport()
         Dim hRpt As Integer
-        Dim vRow As Object
-        Dim vCol As Object
         Dim iFormula As Object
         Dim vDateTime As Object
         Dim TRArray() As TransactionInfo
@@ -274,7 +270,6 @@ ExpandPArrayToTRArrayError:
         Dim pArray() As PaymentInfo
         Dim FGrid As System.Windows.Forms.Control
         Dim i As Short
-        Dim j As Integer
         Dim AttorneyFirm As String
         Dim ATTORNEYNAME As String
         Dim StAddress As String
@@ -282,41 +277,22 @@ ExpandPArrayToTRArrayError:
         Dim CityState As String
         Dim PhoneNo As String
         Dim PayApplication As String
-        Dim iLen As Short
         Dim ckShowSplash As Short
         Dim INTERESTFROM As String
-        Dim sHoldMonth As String
-        Dim iHoldDay As Short
-        Dim dDate As Date
-        Dim dDate1 As Date
-        Dim dDate2 As Date
-        Dim dAmount As Double
         Dim Def_directory As String
-        Dim iNullDate As Short
-        Dim iNullAmount As Short
-        Dim iNullFreq As Short
-        Dim iOvrDed As Short
-        Dim iOpenItem As Short
-        Dim iMoRA As Short
         Dim sSHEETLIMITCOL As String
-        Dim iOverLap As Short
         Dim sDISPLAYRIGHTCOL As String
         Dim sCOL1DIVIDER As String
         Dim sCOL2DIVIDER As String
         Dim sCOL3DIVIDER As String
         Dim sCOL4DIVIDER As String
-        Dim sMoRaLimit As String
-        Dim sCrFwd As String
-        Dim sUseBOB As String
         Dim ApplySettings As Short
         Dim ApplyHeadings As Short
         Dim ColorToUse As String
-        Dim sCrFwdTZ As String
         Dim sWksName As String
         Dim sDefName As String
         Dim aRptFormulaColumns() As String
         Dim sIntType As String
-        Dim vLastRow As Object
         Dim vBaseBalance As Double
         Dim ApplyCreditForward As Short
         Dim ApplyColors As Integer
@@ -527,16 +503,16 @@ ExpandPArrayToTRArrayError:
         '//-------------------------------------------------------------
         Application.DoEvents()
         ' Saved preferences are applied only when the registry value ApplySettings is 1.
-        ApplySettings = CShort(GetSetting(CStr(Get_sVersion()), "Preferences", "ApplySettings", CStr(0)))
+        ApplySettings = CShort(GetSetting(Get_sVersion(), "Preferences", "ApplySettings", "0"))
         If ApplySettings = 1 Then
-            Call GetArrearPrefs(CStr(Get_sVersion()), AttorneyFirm, ATTORNEYNAME, StAddress, ADDRESS2, CityState, PhoneNo, ckShowSplash, Def_directory, PayApplication, INTERESTFROM, ApplySettings, ApplyHeadings, ApplyColors, ColorToUse, ApplyCreditForward)
+            Call GetArrearPrefs(Get_sVersion(), AttorneyFirm, ATTORNEYNAME, StAddress, ADDRESS2, CityState, PhoneNo, ckShowSplash, Def_directory, PayApplication, INTERESTFROM, ApplySettings, ApplyHeadings, ApplyColors, ColorToUse, ApplyCreditForward)
             Call ApplyPrefsToCurrentSheet(AttorneyFirm, ATTORNEYNAME, StAddress, ADDRESS2, CityState, PhoneNo, PayApplication, INTERESTFROM, ApplyCreditForward)
         End If
         '//----------------------------------------------------------------------------
         '//  Need to set Credit Fwd value here to insurue zero amounts when adjustment inserted
         '//----------------------------------------------------------------------------
-        If GetSetting(CStr(Get_sVersion()), "Preferences", "ApplyCreditFwd", CStr(0)) = CStr(1) Then
-            Call ResetFieldInARBook("CREDITFWD", CStr(1))
+        If GetSetting(Get_sVersion(), "Preferences", "ApplyCreditFwd", "0") = "1" Then
+            Call ResetFieldInARBook("CREDITFWD", "1")
         End If
         '//-----------------------------------------------------
         '//  Recalc and build up arrear array info
@@ -546,7 +522,7 @@ ExpandPArrayToTRArrayError:
             Call SetHiddenTZColumns(bMedical, bDental)
         End If
         frmMainForm.F1Book1.Recalc()
-        Dim pstrTemp, vPrintRange As Object
+        Dim pstrTemp As Object
         pstrTemp = "Report!$A$1:$"
         If frmMainForm.Check1.Visible Then
             iResponse = MsgBox("Print entire report?", vbYesNo + MsgBoxStyle.Question, "Print entire Report?")

@@ -5,14 +5,11 @@ Imports VB = Microsoft.VisualBasic
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Partial Module modArMstr_Generic
     Public Sub Main()
-        Dim oBox, sAppPath, sLastAccess, n As Object
+        Dim sAppPath, sLastAccess As Object
         Dim LastAccessDate As Date
-        Dim surr, crit, sterm, lterm, PayApplication, INTERESTFROM As String
+        Dim PayApplication, INTERESTFROM As String
         Dim line As String
-        Dim service, retire, civilian, general As String
-        Dim officer() As String
-        Dim enlisted() As String
-        Dim ApplyCreditForward, bfact, i As Short
+        Dim ApplyCreditForward As Short
         Dim ApplyColors As Integer
         Dim ColorToUse As String
         Dim ApplyHeadings, ApplySettings As Short
@@ -20,42 +17,22 @@ Partial Module modArMstr_Generic
         Dim ATTORNEYNAME As String
         Dim StAddress, ADDRESS2, CityState, PhoneNo As String
         Dim ckShowSplash As Short
-        Dim tstr2 As String
         Dim msg As String
-        Dim CTmp As String
         Dim Def_directory As String
         Dim progdef As String
         Dim sTmp As String
-        Dim iTmp As Short
-        Dim gttmp As Boolean
-        Dim Tline As Short
-        Dim EmployVer As String
-        Dim sAutoSave As Short
-        Dim nAutoSaveMin As Integer
-        Dim sMultiUser As String
-        Dim sARFolder As String
-        Dim dInstallDate, dLastAllowedUpdate As Date
+        Dim dLastAllowedUpdate As Date
         Dim ai As Integer
-        Dim oNoOneTime As Object
         Dim sSoftNameVersion As String
         Dim sVersion As String
         Dim bFirstTime As Boolean
         Dim bFirstPass As Boolean
         Dim sTitle As String
         Dim sPath As String
-        Dim iChoice As Integer
         Dim CmdAR As Object
-        Dim allowedFiles() As String
-        Dim allowedFilecount As Integer
         Dim sHelpFile As String
-        Dim usehelpfile As String
-        Dim sHelpPath As String
-        Dim bTIMEbasedApproved As Boolean
         Dim bTRAININGver As Boolean
-        Dim hform As Object
-        Dim sINstallType As String
         Dim bEvaluation As Boolean
-        Dim limitcaller As Boolean
         Dim sFileName As String
         Dim KillFile As Integer
         Dim CallOS As String
@@ -67,7 +44,6 @@ Partial Module modArMstr_Generic
         bFirstPass = True
 
         sVersion = CSC_Utilities.Get_sVersion
-        Dim LongVer As Integer
         Dim LongVerStr As String = ""
         sSoftNameVersion = CSC_Utilities.Get_sFullVersionName(LongVerStr)
 
@@ -533,7 +509,7 @@ EndSub:
             ' A non-numeric amount is reset to "0" in the grid itself before formatting. For
             ' example, 12.5 shows as "12.50".
             If Not IsNumeric(MSFlexgrid.CurrentCell.Value) Then
-                MSFlexgrid.CurrentCell.Value = CStr(0)
+                MSFlexgrid.CurrentCell.Value = "0"
             End If
             frmMainForm.GTMaskNum1.Text = VB6.Format(CDbl(MSFlexgrid.CurrentCell.Value), "#0.00")
             System.Windows.Forms.Application.DoEvents()

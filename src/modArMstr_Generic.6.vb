@@ -25,7 +25,6 @@ Partial Module modArMstr_Generic
 
         'sort out the code and change programming
 
-        Dim iSkipCol As Integer, iAppendCol As Integer
 
         iLeft = 0 : iTop = 0
 
@@ -125,7 +124,7 @@ Partial Module modArMstr_Generic
             If Not IsNumeric(MSFlexgrid.CurrentCell.Value) Then
                 ' The non-numeric value is overwritten in the grid cell itself. This guarantees
                 ' the CDbl below cannot fail on text.
-                MSFlexgrid.CurrentCell.Value = CStr(0)
+                MSFlexgrid.CurrentCell.Value = "0"
             End If
 
             ' The value is shown with two decimals, for example 5 becomes "5.00" and 0.5 becomes
@@ -435,17 +434,12 @@ L1:
         Dim Heading As Object, footer As Object
         Dim Magnification As Integer
 
-        Dim [STop] As Integer, SBottom As Short
-        Dim FromPage As Object, lngFrom As Integer, lngTo As Integer
+        Dim lngFrom As Integer, lngTo As Integer
 
         'need to count the rows and columns for setting where the page should start
         '/and stop
-        Dim Columns As Integer, Rows As Integer, lFromPage As Integer, lToPage As Integer
-        Dim iPageLoop As Object
 
         'declared here instead of using Global statement
-        Dim dblPageCount As Double
-        Dim iCount1 As Integer, iCount2 As Integer
 
         Dim Result As Object
         Dim ScaleToFit As Object
@@ -500,7 +494,6 @@ L1:
         'first, determine where you will start and stop print
         'not passing in anything now - FROMPAge is integer apparently, not double
         Dim sPagesVar As Object
-        Dim sHFVar As Object
         Dim PercentVar As Double
         'set the Print Area
         sPagesVar = frmMainForm.F1Book1.DefinedName(sPrintArea)
@@ -567,9 +560,6 @@ L1:
         'become 1 bigger than the of entries in the flexgrid.
 
         Dim i As Integer
-        Dim sDate As String
-        Dim sAmount As String
-        Dim sFrequency As String
         Dim lastarraycnt As Integer
         Dim rowcnt As Integer
 

@@ -66,7 +66,7 @@ Partial Module modArMstr_Generic
         Dim xx As Short
 
         Dim sCurrentFilename As String
-        Dim sVersion As String = CStr(Get_sVersion)
+        Dim sVersion As String = Get_sVersion
         Dim sFullVersionname As String = Get_sFullVersionName("")
         writeLogItem("Entering recallARfile", False)
 
@@ -78,7 +78,7 @@ Partial Module modArMstr_Generic
         End If
 
         ' An empty slot returns "", which then goes to ok_to_get_file.
-        USERFILELIST = GetSetting(CStr(Get_sVersion), "FILELIST", CStr(iFNum), "")
+        USERFILELIST = GetSetting(Get_sVersion, "FILELIST", CStr(iFNum), "")
 
         If ok_to_get_file(USERFILELIST) = True Then
             ' Evaluation installs never get the save prompt, even when modified.
@@ -92,8 +92,8 @@ Partial Module modArMstr_Generic
                 ' upd False. With an existing file it is called with upd True.
                 If ifound = False Or sCurrentFilename = "" Then
 
-                    xx = MsgBox("The currentfile has not been saved. Do you wish to save it now?", CType(MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton1, MsgBoxStyle), sFullVersionname + "File not saved")
-                    If (xx = CType(vbYes, Short)) Then
+                    xx = MsgBox("The currentfile has not been saved. Do you wish to save it now?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton1, sFullVersionname + "File not saved")
+                    If (xx = vbYes) Then
                         upd = False
                         saveARFile(upd)
                         getARdatafromfile(USERFILELIST, bDidntOpenFile)
@@ -101,13 +101,13 @@ Partial Module modArMstr_Generic
                             ARfilelistmanage(USERFILELIST, frmMainForm)
 
                         End If
-                    ElseIf (xx = CType(vbNo, Short)) Then
+                    ElseIf (xx = vbNo) Then
                         getARdatafromfile(USERFILELIST, bDidntOpenFile)
                         If bDidntOpenFile = False Then
                             ARfilelistmanage(USERFILELIST, frmMainForm)
 
                         End If
-                    ElseIf (xx = CType(vbCancel, Short)) Then
+                    ElseIf (xx = vbCancel) Then
                         ' Cancel returns before gbModified is cleared, so the current case
                         ' stays marked as modified.
                         refreshTab()
@@ -116,8 +116,8 @@ Partial Module modArMstr_Generic
                     End If
 
                 Else
-                    xx = MsgBox("The current file has been modified. Do you wish to save it now?", CType(MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton1, MsgBoxStyle), sFullVersionname + "Save File")
-                    If (xx = CType(vbYes, Short)) Then
+                    xx = MsgBox("The current file has been modified. Do you wish to save it now?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Question + MsgBoxStyle.DefaultButton1, sFullVersionname + "Save File")
+                    If (xx = vbYes) Then
                         upd = True
                         saveARFile(upd)
 
@@ -128,14 +128,14 @@ Partial Module modArMstr_Generic
                         End If
 
 
-                    ElseIf (xx = CType(vbNo, Short)) Then
+                    ElseIf (xx = vbNo) Then
                         getARdatafromfile(USERFILELIST, bDidntOpenFile)
                         If bDidntOpenFile = False Then
                             ARfilelistmanage(USERFILELIST, frmMainForm)
 
                         End If
 
-                    ElseIf (xx = CType(vbCancel, Short)) Then
+                    ElseIf (xx = vbCancel) Then
                         refreshTab()
                         Exit Sub
 
@@ -344,7 +344,7 @@ BadMaint:
                             MsgText = "Beginning Date for Report is after earliest date of support obligation" & vbCr
                             MsgText = MsgText & "Do you want to set the Beginning date equal to earliest obligation date?" & vbCr
                             MsgText = MsgText & "(to ensure all obligations are on the report)"
-                            SVariable = MsgBox(MsgText, CType(MsgBoxStyle.YesNo + MsgBoxStyle.Question, MsgBoxStyle), "Obligation Date")
+                            SVariable = MsgBox(MsgText, MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Obligation Date")
                             If (SVariable = MsgBoxResult.Yes) Then
 
                                 frmMainForm.BEGINNINGDATE.Text = CStr(hearingdate)
@@ -410,7 +410,7 @@ BadMaint:
             Dim ScaleVar As String
             ' The scale is saved per view as "<ViewName>Scale". "None" means no saved value,
             ' so the current scale is kept. A saved non-numeric value makes CShort throw.
-            ScaleVar = CStr(GetSetting(sVersion, "Preferences", ViewName & "Scale", "None"))
+            ScaleVar = GetSetting(sVersion, "Preferences", ViewName & "Scale", "None")
             If ScaleVar = "None" Then
                 ScaleVar = CStr(.DisplayF1Book.ViewScale)
             Else

@@ -288,7 +288,7 @@ SvArrearPrefs_err:
 		' gbTemp is set to True only when the user cancels the save dialog.
 		CSC_Utilities.gbTemp = False
 		
-		Dim rtnval, errl As Object
+		Dim errl As Object
 		Dim reply As System.Windows.Forms.DialogResult
 		Dim iNFile As Short
 		Dim sFileName, sPrintFooter, sPrintHeader As String

@@ -43,8 +43,7 @@ Partial Module modArMstr_Generic
 
     Public Sub AddTextToReport()
         Dim sInterest As String
-        Dim sText As String
-        Dim iRow, iCol As Integer
+        Dim iRow As Integer
         CSC_Utilities.writeLogItem("Entering AddTextToReport", False)
         frmMainForm.F1Book1.ClearClipboard()
         ' The StateText range is copied here and pasted as values into column B of the
@@ -85,19 +84,19 @@ Partial Module modArMstr_Generic
     Public Sub AddUnderLyingOrdersToReport()
         Dim udtALimonyArray(), udtChildSupportArray(), udtMSOArray(), udtDSOArray() As JudgmentInfo
         Dim hView As Object
-        Dim lUBound, lNext, lRow, lCol, lFound As Integer
+        Dim lNext, lRow, lFound As Integer
         Dim sOrderType As String
         Dim iFrequencyCol, iDescriptionCol, iDateCol, iAmountCol As Integer
         On Error GoTo EndIt
         CSC_Utilities.writeLogItem("Entering AddUnderLyingOrdersToReport", False)
         Dim sState As String = frmMainForm.STATE.Text
-        Call ReadJGridToArray(CType(frmMainForm.FlexAlimony, DataGridView), udtALimonyArray)
+        Call ReadJGridToArray(frmMainForm.FlexAlimony, udtALimonyArray)
         Call SortJArrayData(udtALimonyArray)
-        Call ReadJGridToArray(CType(frmMainForm.flexchildsupport, DataGridView), udtChildSupportArray)
+        Call ReadJGridToArray(frmMainForm.flexchildsupport, udtChildSupportArray)
         Call SortJArrayData(udtChildSupportArray)
-        Call ReadJGridToArray(CType(frmMainForm.flexMSO, DataGridView), udtMSOArray)
+        Call ReadJGridToArray(frmMainForm.flexMSO, udtMSOArray)
         Call SortJArrayData(udtMSOArray)
-        Call ReadJGridToArray(CType(frmMainForm.flexDSO, DataGridView), udtDSOArray)
+        Call ReadJGridToArray(frmMainForm.flexDSO, udtDSOArray)
         Call SortJArrayData(udtDSOArray)
         ' See if this form has a column assigned for the underlying orders; if so, get the column number
         sOrderType = GetSpecificField("COL4UNDERORDER")
@@ -225,8 +224,8 @@ EndIt:
     ''' column 4 the label.
     ''' </summary>
     Public Sub AddRateDateToTransArray(ByRef TransArray() As TransactionInfo, ByRef sIntAppTime As String)
-        Dim dTransDate, dTransStartDate, dTransEndDate, dRepEndDate, dRepStartDate, dMinDate As Date
-        Dim iCount, lRow, lNext As Integer
+        Dim dTransStartDate, dTransEndDate, dRepEndDate, dRepStartDate, dMinDate As Date
+        Dim iCount, lRow As Integer
         Dim bDateFound As Boolean
         CSC_Utilities.writeLogItem("Entering AddRateDateToTransArray", False)
         ' The purpose of this function is to add dates to the transaction array
