@@ -11,8 +11,6 @@ Friend Class frmGeneratePayment
 		Dim Index As Integer = Command4.GetIndex(eventSender)
 		Dim JudgmentArray() As JudgmentInfo
 		Dim transArray() As TransactionInfo
-		Dim TransCnt As Integer
-		Dim z0 As Date
 		Dim resp As MsgBoxResult
 		Select Case Index
 			Case 0
@@ -71,12 +69,8 @@ Friend Class frmGeneratePayment
                 JudgmentArray(2).jFrequency = "End-Date"
 				
 				ReDim transArray(0)
-                ' z0 is never assigned, so it passes the default Date value.
-                ExpandJArrayToTRArray(JudgmentArray, transArray, eJtypes.Paym, CDate(gtnEndDate.TextDisplay), z0)
+                ExpandJArrayToTRArray(JudgmentArray, transArray, eJtypes.Paym, CDate(gtnEndDate.TextDisplay))
 				
-				
-				For TransCnt = 0 To UBound(transArray)
-				Next 
                 PopulateJGridfromArray(Me.FlexPayment, transArray)
 				
 				Me.Command4(0).Enabled = True

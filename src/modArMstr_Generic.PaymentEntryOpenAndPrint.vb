@@ -1,8 +1,6 @@
-Imports stdole
 Imports GARVANEX_Utilities.modUtilities
 Imports SftMaskLib70
 Imports ComctlLib
-Imports Scripting
 Imports GARVANEX_Utilities
 Imports Microsoft.VisualBasic.Compatibility
 
