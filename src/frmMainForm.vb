@@ -179,13 +179,16 @@ Friend Class frmMainForm
 	End Sub
 
 	'---------------------------------------------------------------- menus
+	' A case loaded while the report page is open is shown in its own report.
 	Private Sub mnuNewFile_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuNewFile.Click
 		OpenARFile(GetSetting(Get_sVersion(), "Preferences", "Def_file_locs", "C:\program files\Alvotra\support\") & "Default." & gsVersion & "8")
+		If SSTab1.SelectedIndex = 3 Then BuildReport()
 		refreshTab()
 	End Sub
 
 	Private Sub mnuFileOpen_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuFileOpen.Click
 		OpenARFile()
+		If SSTab1.SelectedIndex = 3 Then BuildReport()
 		refreshTab()
 	End Sub
 
@@ -214,6 +217,7 @@ Friend Class frmMainForm
 
 	Private Sub mnufile1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnufile1.Click
 		recallARfile(mnufile1.GetIndex(eventSender))
+		If SSTab1.SelectedIndex = 3 Then BuildReport() : refreshTab()
 	End Sub
 
 	Private Sub mnuExit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuExit.Click

@@ -56,6 +56,21 @@ Public Class FileTests
                            End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ACaseReopenedOnTheReportPageShowsItsOwnStatesReport()
+        OnUi("EVALUATION", Sub()
+                               OpenCase()
+                               ARfilelistmanage(Path.Combine(CaseDir, "Evaluation.AM8"), Main)
+                               Main.STATE.Text = "MO"
+                               Main.SSTab1.SelectedIndex = 3
+                               Assert.Equal("Missouri interest rates have been applied.", Main.F1Book1.get_TextRC(6, 2))
+                               Main.mnufile1(1).PerformClick()
+                               Assert.Equal("KS", Main.STATE.Text)
+                               Main.F1Book1.Sheet = 7
+                               Assert.Equal("Kansas interest rates have been applied.", Main.F1Book1.get_TextRC(6, 2))
+                           End Sub)
+    End Sub
+
     ' Runs the autosave timer for a while; a window that opens stops it and is counted and closed.
     Private Shared Function WindowsWhileAutosaving() As Integer
         Dim nWindows As Integer
